@@ -1,0 +1,131 @@
+Imports Microsoft.Win32
+
+Class MainForm2
+
+    Private Const SHCNE_ASSOCCHANGED As Integer = &H8000000
+    Private Const SHCNF_FLUSHNOWAIT As Integer = &H2000
+
+    Private Declare Sub SHChangeNotify Lib "shell32.dll" (ByVal wEventId As Integer, ByVal uFlags As Integer, ByVal dwItem1 As System.IntPtr, ByVal dwItem2 As System.IntPtr)
+
+    Private Sub cmdEXIT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEXIT.Click
+        Me.Close()
+    End Sub
+
+    Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        AssociationCheckBox.Checked = Me.IsAssociated(ProgID)
+        chkPosition.Checked = SAVE_POSITION
+    End Sub
+
+    Private Sub cmdSAVE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSAVE.Click
+
+        Dim fUpdate As Boolean = ApplyChanges(ProgID)
+
+        If (fUpdate) Then
+            NotifyShellAssocChanged()
+        End If
+
+        SAVE_POSITION = chkPosition.Checked
+
+        SaveSetting(WinPLget, WinPLget, "SavePosition", IIf(SAVE_POSITION, "1", "0"))
+
+        Me.Close()
+
+    End Sub
+
+
+    Private Function ApplyChanges(ByVal sId As String) As Boolean
+
+        Dim fChk As Boolean = IsAssociated(sId)
+        Dim fCreate As Boolean = AssociationCheckBox.Checked And Not fChk
+
+        If fCreate Then
+            Me.SetAssociation(True, sId, 1)
+            Return True
+        End If
+
+        Dim fDelete As Boolean = Not AssociationCheckBox.Checked And fChk
+
+        If fDelete Then
+            Me.SetAssociation(False, sId, 0)
+            Return True
+        End If
+    End Function
+
+    ' --- FUNCIONES DE RUTINA --------------------------------------------------------------------------------
+
+    Friend Sub SetAssociation(ByVal mAction As Boolean, ByVal sId As String, Optional ByVal iIcons As Integer = 0)
+
+        Try
+            If mAction = True Then
+                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, sId, vbNullString, WinPLget & sId)
+                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, WinPLget & sId & "\DefaultIcon", vbNullString, Application.StartupPath & "\WinPL.exe")
+                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, WinPLget & sId & "\Shell\Open\Command", vbNullString, Application.StartupPath & "\WinPL.exe %1 " & iIcons)
+
+            Else
+                Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(WinPLget & sId)
+                Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(sId)
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, WinPLget)
+        End Try
+
+
+    End Sub
+
+    Friend Function IsAssociated(ByVal sId As String) As Boolean
+        Dim keyTemp As RegistryKey
+        Try
+
+            keyTemp = Registry.ClassesRoot.OpenSubKey(sId, False)
+            If Not keyTemp Is Nothing Then
+                If CStr(ReadRegistryString(keyTemp, vbNullString, "")) = WinPLget & sId Then
+                    IsAssociated = True
+                End If
+                keyTemp.Close()
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, WinPLget)
+        End Try
+
+    End Function
+
+    Friend Sub NotifyShellAssocChanged()
+        SHChangeNotify(SHCNE_ASSOCCHANGED, SHCNF_FLUSHNOWAIT, IntPtr.Zero, IntPtr.Zero)
+    End Sub
+
+    Friend Function ReadRegistryString(ByVal k1 As RegistryKey, ByVal Key As String, ByVal Def As String) As String
+
+        Dim temp As Object
+
+        Try
+
+            temp = k1.GetValue(Key, Nothing)
+            If temp Is Nothing Then
+                ReadRegistryString = Def
+            Else
+                ReadRegistryString = CStr(temp)
+            End If
+
+        Catch
+            ReadRegistryString = vbNullString
+        End Try
+
+    End Function
+
+    Friend Function WriteRegistryValue(ByVal k1 As RegistryKey, ByVal Subkey As String, ByVal Key As String, ByVal Value As String) As Boolean
+        Dim keyTry As RegistryKey
+        Try
+
+
+            keyTry = k1.OpenSubKey(Subkey, True)
+            If keyTry Is Nothing Then keyTry = k1.CreateSubKey(Subkey)
+            keyTry.SetValue(Key, Value)
+            keyTry.Close()
+            WriteRegistryValue = True
+
+        Catch
+        End Try
+    End Function
+
+
+End Class
