@@ -1,5 +1,5 @@
 Imports System.IO
-Imports App.Config.Resources
+Imports App.My.Resources
 
 Friend Class ArchiveFile
 
@@ -55,7 +55,7 @@ Friend Class ArchiveFile
         LibCnt = 0
         MaxFileLen = 0
         Globals.SaveRecentFiles(path)
-        Globals.fMain.LV.Items.Clear()
+        Globals.fMain.FileListView.Items.Clear()
 
         If InitBinRead() Then
             LoadData()
@@ -268,7 +268,7 @@ Friend Class ArchiveFile
 
             HeadSize = 0
 
-            For Each i In Globals.fMain.LV.Items
+            For Each i In Globals.fMain.FileListView.Items
                 Dim p As Globals.ListItemData = i.Tag
                 If p.Kind <> FileBrowser.ItemKind.Up And (Not i.Selected Or CreateBak) Then
                     br.BaseStream.Position = p.Offset
@@ -282,7 +282,7 @@ Friend Class ArchiveFile
 
             WriteHeadStartInfo(data, HeadSize)
 
-            For Each i In Globals.fMain.LV.Items
+            For Each i In Globals.fMain.FileListView.Items
                 Dim p As Globals.ListItemData = i.Tag
                 If p.Kind <> FileBrowser.ItemKind.Up And (Not i.Selected Or CreateBak) Then
                     Dim l As Integer = p.Name.Length
@@ -317,7 +317,7 @@ Friend Class ArchiveFile
             System.IO.File.Move(tmpFn, FileName)
 
             OpenArchive(FileName)
-            Globals.fMain.dy()
+            Globals.fMain.UpdateStatus()
         Catch ex As Exception
             MsgBox(If(CreateBak, StringLookup.Resolve(""), StringLookup.Resolve("")) & StringLookup.Resolve(vbVerticalTab) & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
         Finally
@@ -345,7 +345,7 @@ Friend Class ArchiveFile
                 baseFull &= Path.DirectorySeparatorChar
             End If
 
-            si = Globals.fMain.LV.SelectedItems
+            si = Globals.fMain.FileListView.SelectedItems
 
             For Each lvi In si
                 Dim p As Globals.ListItemData = lvi.Tag
@@ -548,7 +548,7 @@ Friend Class ArchiveFile
 
             HeadSize = 0
 
-            For Each i In Globals.fMain.LV.Items
+            For Each i In Globals.fMain.FileListView.Items
                 Dim p As Globals.ListItemData = i.Tag
 
                 If p.Kind = FileBrowser.ItemKind.Up Or Not i.Selected Then Continue For
@@ -568,7 +568,7 @@ Friend Class ArchiveFile
 
             WriteHeadStartInfo(data, HeadSize)
 
-            For Each i In Globals.fMain.LV.Items
+            For Each i In Globals.fMain.FileListView.Items
                 Dim p As Globals.ListItemData = i.Tag
 
                 If p.Kind = FileBrowser.ItemKind.Up Or Not i.Selected Then Continue For
@@ -679,7 +679,7 @@ Friend Class ArchiveFile
         If LibCnt <> 0 Then
             Dim o As Integer
 
-            For Each i As ListViewItem In Globals.fMain.LV.Items
+            For Each i As ListViewItem In Globals.fMain.FileListView.Items
                 Dim p As Globals.ListItemData = i.Tag
 
                 If p.Kind = FileBrowser.ItemKind.File Then

@@ -22,7 +22,7 @@ Module DialogHelpers
         dlg.Title = title
         dlg.FileName = fileName
         If initialDir = "" Then
-            initialDir = GetSetting(StringLookup.Resolve("Rŭɭ͒э"), "", "", CurDir)
+            initialDir = GetSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "DialogFolder", CurDir)
         End If
         If Not DirectoryExistsOrReport(initialDir, False) Then
             initialDir = CurDir()
@@ -44,7 +44,7 @@ Module DialogHelpers
                 result = dlg.FileName
                 lastDir = GetParentDirectory(result)
             End If
-            SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), "", "", lastDir)
+            SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "DialogFolder", lastDir)
         End Select
         dlg.Dispose()
         Return result
@@ -94,7 +94,7 @@ Module DialogHelpers
         dlg.FilterIndex = index
         dlg.FileName = fileName
         If initialDir = "" Then
-            initialDir = GetSetting(StringLookup.Resolve("Rŭɭ͒э"), "", "", CurDir)
+            initialDir = GetSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "DialogFolder", CurDir)
         End If
         If Not DirectoryExistsOrReport(initialDir, False) Then
             initialDir = CurDir()
@@ -103,7 +103,7 @@ Module DialogHelpers
         Select Case dlg.ShowDialog
         Case DialogResult.OK
             result = dlg.FileName
-            SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), "", "", GetParentDirectory(dlg.FileName))
+            SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "DialogFolder", GetParentDirectory(dlg.FileName))
         End Select
         dlg.Dispose()
         Return result
@@ -142,7 +142,7 @@ Module DialogHelpers
         Dim dlg As New FolderBrowserDialog
         Dim result As String = ""
         If startDir = "" Then
-            startDir = GetSetting(StringLookup.Resolve("Rŭɭ͒э"), "", "", CurDir)
+            startDir = GetSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "DialogFolder", CurDir)
         End If
         If Not DirectoryExistsOrReport(startDir, False) Then
             startDir = CurDir()

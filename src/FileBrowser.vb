@@ -12,20 +12,23 @@ Module FileBrowser
         Dir = 2
         File = 3
         ArchFile = 4
+        Diff = 5
     End Enum
+
+    Friend ReadOnly ProgID As String = StringLookup.Resolve("-Ųɭ")
 
     'Opens PLLIB library into Library variable and shows media files in Main Window
     Friend Sub OpenLibrary(ByVal fileName As String)
         library = New ArchiveFile
         library.OpenArchive(fileName)
-        fMain.RefreshMainView()
+        fMain.UpdateStatus()
     End Sub
 
     'Opens PLM Playlist into Library variable and shows media files in Main Window
     Friend Sub TryLoadLibrary(ByVal fileName As String)
         library = New ArchiveFile
         If library.CreateArchive(fileName) = False Then library = Nothing
-        fMain.RefreshMainView()
+        fMain.UpdateStatus()
     End Sub
 
     Friend Function FileExistsOrReport(ByVal fileName As String, ByVal report As Boolean) As Boolean
@@ -71,16 +74,16 @@ Module FileBrowser
         Dim itemColor As System.Drawing.Color
 
         If dirPath = "" Then
-            dirPath = CStr(fMain.LV.Tag)
+            dirPath = CStr(fMain.FileListView.Tag)
             If dirPath = "" Then Exit Sub
         Else
             If Not dirPath.EndsWith(StringLookup.Resolve("]")) Then dirPath &= StringLookup.Resolve("]")
-            SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), "", "", dirPath)
-            fMain.LV.Tag = dirPath
+            SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "Folder", dirPath)
+            fMain.FileListView.Tag = dirPath
         End If
         selected = selected.TrimEnd("\"c)
 
-        fMain.LV.Items.Clear()
+        fMain.FileListView.Items.Clear()
         AddListItem(ItemKind.Up, "", dirPath, 0, Nothing, Nothing, 0, StringLookup.Resolve("wű"), selected = "", System.Drawing.Color.Empty)
         dirInfo = New DirectoryInfo(dirPath)
         Dim isSelected As Boolean
@@ -92,7 +95,7 @@ Module FileBrowser
             Next
             files = dirInfo.GetFiles
             For Each fileItem As FileInfo In files
-                If fileItem.Extension.ToLower = StringLookup.Resolve("-Ųɭ") Then
+                If fileItem.Extension.ToLower = ProgID Then
                     kind = ItemKind.ArchFile
                     itemColor = System.Drawing.Color.LightGreen
                 Else
@@ -102,7 +105,7 @@ Module FileBrowser
                 isSelected = (fileItem.FullName = selected)
                 AddListItem(kind, fileItem.Name, fileItem.FullName, CInt(fileItem.Length), fileItem.LastWriteTime, Nothing, 0, StringLookup.Resolve("bŪɮͤ"), isSelected, itemColor)
             Next
-            fMain.RefreshMainView()
+            fMain.UpdateStatus()
         Catch exc As Exception
             MsgBox("" & dirInfo.FullName & StringLookup.Resolve("""ĉȉ̏Ћ") & exc.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
         End Try
@@ -113,8 +116,8 @@ Module FileBrowser
         Dim drives() As System.IO.DriveInfo
         Dim imageKey As String = ""
         Dim rootMatches As Boolean
-        fMain.LV.Tag = ""
-        fMain.LV.Items.Clear()
+        fMain.FileListView.Tag = ""
+        fMain.FileListView.Items.Clear()
         drives = System.IO.DriveInfo.GetDrives
         For Each drive In drives
             If drive.IsReady = False Then
@@ -137,7 +140,7 @@ Module FileBrowser
             End Select
             AddListItem(ItemKind.Disk, drive.Name & StringLookup.Resolve("#Ģɚ") & drive.VolumeLabel & StringLookup.Resolve("\"), drive.Name, -1, Nothing, Nothing, 0, imageKey, selected = drive.Name, New System.Drawing.Color)
         Next
-        fMain.RefreshMainView()
+        fMain.UpdateStatus()
     End Sub
 
     Private Sub UpdateItemText(ByRef item As ListViewItem, ByVal text As String)

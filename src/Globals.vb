@@ -32,16 +32,16 @@ Partial Module Globals
 
     UpdateMainForm()
 
-    SAVE_POSITION = (GetSetting(APP_NAME, "", "", "0") = "0")
+    SAVE_POSITION = (GetSetting(APP_NAME, SETT_APP, "SavePosition", "0") = "1")
     ' Iba ak je to nastavené v RegEdit
     If SAVE_POSITION Then
-      If GetSetting(APP_NAME, "", "", "0") = "0" Then
+      If GetSetting(APP_NAME, SETT_STR, "WindowState", "0") = "0" Then
         fMain.WindowState = FormWindowState.Maximized
       Else
-        fMain.Left = GetSetting(APP_NAME, "", "", CStr(fMain.Left))
-        fMain.Top = GetSetting(APP_NAME, "", "", CStr(fMain.Top))
-        fMain.Width = GetSetting(APP_NAME, "", "", CStr(fMain.Width))
-        fMain.Height = GetSetting(APP_NAME, "", "", CStr(fMain.Height))
+        fMain.Left = GetSetting(APP_NAME, SETT_STR, "Left", CStr(fMain.Left))
+        fMain.Top = GetSetting(APP_NAME, SETT_STR, "Top", CStr(fMain.Top))
+        fMain.Width = GetSetting(APP_NAME, SETT_STR, "Width", CStr(fMain.Width))
+        fMain.Height = GetSetting(APP_NAME, SETT_STR, "Height", CStr(fMain.Height))
         ' Korekcia na zarovnanie do stredu
         CenterOnScreen(fMain)
       End If
@@ -52,17 +52,8 @@ Partial Module Globals
 
     Crc32.InitCrcTable()
 
-    '-- Otvaraný súbor
-    Dim fileName = Command.Trim
-    Select Case fileName
-      Case ""
-      Case Else
-        fileName = fileName.Replace("""", "")
-        FileBrowser.OpenLibrary(fileName)
-    End Select
-
     '-- Pracovný adresár
-    Dim SetDir As String = GetSetting(APP_NAME, "", "", "")
+    Dim SetDir As String = GetSetting(APP_NAME, SETT_STR, "Folder", "")
     Select Case SetDir
       Case ""
         FileBrowser.ListDrives("")
@@ -72,6 +63,15 @@ Partial Module Globals
         Else
           FileBrowser.ListDrives("")
         End If
+    End Select
+
+    '-- Otvaraný súbor
+    Dim fileName = Command.Trim
+    Select Case fileName
+      Case ""
+      Case Else
+        fileName = fileName.Replace("""", "")
+        FileBrowser.OpenLibrary(fileName)
     End Select
 
   End Sub
@@ -100,7 +100,7 @@ Partial Module Globals
       Dim recent As New List(Of String)
       Dim i As Integer
       For i = 1 To MRU_CNT
-        Dim entry = GetSetting(APP_NAME, "", i, "")
+        Dim entry = GetSetting(APP_NAME, "Recent", i, "")
         If entry = "" Or Not FileBrowser.FileExistsOrReport(entry, False) Then Continue For
         recent.Add(entry)
       Next
@@ -112,14 +112,33 @@ Partial Module Globals
       i = 0
       For Each entry In recent
         i += 1
-        SaveSetting(APP_NAME, "", i, entry)
+        SaveSetting(APP_NAME, "Recent", i, entry)
         If i = MRU_CNT Then Exit For
       Next
+      For i = i + 1 To MRU_CNT : SaveSetting(APP_NAME, "Recent", i, "") : Next
 
     End With
 
     '-- Hlavná obrazovka
     UpdateMainForm()
+
+  End Sub
+
+  '-- Posledné súbory v menu medzi mnuMRU_Start a mnuMRU_End
+  '-----------------------------------------------------------------------------
+  Friend Sub UpdateMainForm()
+
+    With fMain.mnuFile.DropDownItems
+      Dim first As Integer = .IndexOf(fMain.mnuMRU_Start) + 1
+      Do While .Item(first) IsNot fMain.mnuMRU_End
+        .RemoveAt(first)
+      Loop
+      For i As Integer = MRU_CNT To 1 Step -1
+        Dim entry = GetSetting(APP_NAME, "Recent", i, "")
+        If entry <> "" Then .Insert(first, New ToolStripMenuItem(entry, Nothing, AddressOf fMain.OpenRecentFile))
+      Next
+      fMain.mnuMRU_End.Visible = .IndexOf(fMain.mnuMRU_End) > first
+    End With
 
   End Sub
 

@@ -12,6 +12,12 @@ Public Class ListViewColumnSorter
         Public OrderOfSort As SortOrder = SortOrder.None
         Private ObjectCompare As CaseInsensitiveComparer
 
+        Public Enum ColumnTypes As Integer
+            Text = 0
+            Size = 1
+            DateTime = 2
+        End Enum
+
 
         Public Sub New()
             ObjectCompare = New CaseInsensitiveComparer()

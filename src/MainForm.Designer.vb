@@ -112,7 +112,7 @@ Partial Class MainForm
         '
         'tsbOPEN
         '
-        Me.tsbOPEN.Image = CType(resources.GetObject(""), System.Drawing.Image)
+        Me.tsbOPEN.Image = CType(resources.GetObject("tsbOPEN.Image"), System.Drawing.Image)
         Me.tsbOPEN.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.tsbOPEN.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbOPEN.Name = ""
@@ -124,7 +124,7 @@ Partial Class MainForm
         '
         'tsbEXTRACT
         '
-        Me.tsbEXTRACT.Image = CType(resources.GetObject(""), System.Drawing.Image)
+        Me.tsbEXTRACT.Image = CType(resources.GetObject("tsbEXTRACT.Image"), System.Drawing.Image)
         Me.tsbEXTRACT.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.tsbEXTRACT.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbEXTRACT.Name = ""
@@ -136,7 +136,7 @@ Partial Class MainForm
         '
         'tsbADD
         '
-        Me.tsbADD.Image = CType(resources.GetObject(""), System.Drawing.Image)
+        Me.tsbADD.Image = CType(resources.GetObject("tsbADD.Image"), System.Drawing.Image)
         Me.tsbADD.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.tsbADD.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbADD.Name = ""
@@ -148,7 +148,7 @@ Partial Class MainForm
         '
         'tsbDELETE
         '
-        Me.tsbDELETE.Image = CType(resources.GetObject(""), System.Drawing.Image)
+        Me.tsbDELETE.Image = CType(resources.GetObject("tsbDELETE.Image"), System.Drawing.Image)
         Me.tsbDELETE.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.tsbDELETE.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbDELETE.Name = ""
@@ -160,7 +160,7 @@ Partial Class MainForm
         '
         'tsbINFO
         '
-        Me.tsbINFO.Image = CType(resources.GetObject(""), System.Drawing.Image)
+        Me.tsbINFO.Image = CType(resources.GetObject("tsbINFO.Image"), System.Drawing.Image)
         Me.tsbINFO.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.tsbINFO.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbINFO.Name = ""
@@ -172,7 +172,7 @@ Partial Class MainForm
         '
         'tsbDEFRAG
         '
-        Me.tsbDEFRAG.Image = CType(resources.GetObject(""), System.Drawing.Image)
+        Me.tsbDEFRAG.Image = CType(resources.GetObject("tsbDEFRAG.Image"), System.Drawing.Image)
         Me.tsbDEFRAG.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.tsbDEFRAG.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbDEFRAG.Name = ""
@@ -183,7 +183,7 @@ Partial Class MainForm
         '
         'tsbEXIT
         '
-        Me.tsbEXIT.Image = CType(resources.GetObject(""), System.Drawing.Image)
+        Me.tsbEXIT.Image = CType(resources.GetObject("tsbEXIT.Image"), System.Drawing.Image)
         Me.tsbEXIT.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
         Me.tsbEXIT.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbEXIT.Name = ""
@@ -405,7 +405,7 @@ Partial Class MainForm
         '
         'IL
         '
-        Me.IL.ImageStream = CType(resources.GetObject(""), System.Windows.Forms.ImageListStreamer)
+        Me.IL.ImageStream = CType(resources.GetObject("IL.ImageStream"), System.Windows.Forms.ImageListStreamer)
         Me.IL.TransparentColor = System.Drawing.Color.Transparent
         Me.IL.Images.SetKeyName(0, "wű")
         Me.IL.Images.SetKeyName(1, "bŪɮͤ")
@@ -427,7 +427,7 @@ Partial Class MainForm
         Me.Controls.Add(Me.TS)
         Me.Controls.Add(Me.StatusBar)
         Me.Controls.Add(Me.mnuMain)
-        Me.Icon = CType(resources.GetObject(""), System.Drawing.Icon)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MainMenuStrip = Me.mnuMain
         Me.MinimumSize = New System.Drawing.Size(529, 369)
         Me.Name = ""

@@ -17,15 +17,15 @@ Partial Friend Class MainForm
     Private Sub frmMain_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Select Case Me.WindowState
             Case FormWindowState.Maximized
-                SaveSetting("Rŭɭ͒э", "", "", "0")
+                SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "WindowState", "0")
             Case Else
                 Me.WindowState = FormWindowState.Normal
-                Dim sKey As String = "Rŭɭ͒э"
-                SaveSetting(sKey, "", "", Me.Height)
-                SaveSetting("Rŭɭ͒э", "", "", Me.Width)
-                SaveSetting("Rŭɭ͒э", "", "", Me.Left)
-                SaveSetting("Rŭɭ͒э", "", "", Me.Top)
-                SaveSetting("Rŭɭ͒э", "", "", "1")
+                Dim sKey As String = StringLookup.Resolve("Rŭɭ͒э")
+                SaveSetting(sKey, SETT_STR, "Height", Me.Height)
+                SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "Width", Me.Width)
+                SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "Left", Me.Left)
+                SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "Top", Me.Top)
+                SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "WindowState", "1")
         End Select
     End Sub
 
@@ -263,14 +263,14 @@ Partial Friend Class MainForm
     ''' <param name="sPattern"></param>
     Private Sub SelectGroup(ByVal sPattern As String, ByVal bSel As Boolean)
         Dim sPath As String = "Rŭɭ͒э"
-        Dim sFile As String = GetSetting(sPath, "", "", ")Ĭɱ")
+        Dim sFile As String = GetSetting(sPath, SETT_STR, "Mask", ")Ĭɱ")
 
         Dim sMask As String = InputBox("", sPattern, sFile, -1, -1).Trim()
         Select Case sMask
             Case "" : Exit Sub
         End Select
 
-        SaveSetting(sPath, "", "", sMask)
+        SaveSetting(sPath, SETT_STR, "Mask", sMask)
 
         Dim lic As System.Windows.Forms.ListView.ListViewItemCollection = fMain.FileListView.Items
         Dim li As ListViewItem

@@ -26,7 +26,7 @@ Class MainForm2
 
         SAVE_POSITION = chkPosition.Checked
 
-        SaveSetting(WinPLget, WinPLget, "SavePosition", IIf(SAVE_POSITION, "1", "0"))
+        SaveSetting(SETT_APP, SETT_APP, "SavePosition", IIf(SAVE_POSITION, "1", "0"))
 
         Me.Close()
 
@@ -57,16 +57,16 @@ Class MainForm2
 
         Try
             If mAction = True Then
-                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, sId, vbNullString, WinPLget & sId)
-                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, WinPLget & sId & "\DefaultIcon", vbNullString, Application.StartupPath & "\WinPL.exe")
-                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, WinPLget & sId & "\Shell\Open\Command", vbNullString, Application.StartupPath & "\WinPL.exe %1 " & iIcons)
+                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, sId, vbNullString, SETT_APP & sId)
+                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, SETT_APP & sId & "\DefaultIcon", vbNullString, Application.StartupPath & "\WinPL.exe")
+                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, SETT_APP & sId & "\Shell\Open\Command", vbNullString, Application.StartupPath & "\WinPL.exe %1 " & iIcons)
 
             Else
-                Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(WinPLget & sId)
+                Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(SETT_APP & sId)
                 Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(sId)
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Critical, WinPLget)
+            MsgBox(ex.Message, MsgBoxStyle.Critical, SETT_APP)
         End Try
 
 
@@ -78,13 +78,13 @@ Class MainForm2
 
             keyTemp = Registry.ClassesRoot.OpenSubKey(sId, False)
             If Not keyTemp Is Nothing Then
-                If CStr(ReadRegistryString(keyTemp, vbNullString, "")) = WinPLget & sId Then
+                If CStr(ReadRegistryString(keyTemp, vbNullString, "")) = SETT_APP & sId Then
                     IsAssociated = True
                 End If
                 keyTemp.Close()
             End If
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Critical, WinPLget)
+            MsgBox(ex.Message, MsgBoxStyle.Critical, SETT_APP)
         End Try
 
     End Function

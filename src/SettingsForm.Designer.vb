@@ -127,7 +127,7 @@ Partial Class SettingsForm
         Me.Controls.Add(Me.cmdOK)
         Me.Controls.Add(Me.lblFILE)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
-        Me.Icon = CType(resources.GetObject(""), System.Drawing.Icon)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmSAMFile"

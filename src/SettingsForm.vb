@@ -60,7 +60,7 @@ Friend Class SettingsForm
         Dim filePath As String
 
         If txtFILE.Text.Trim = "" Then
-            filePath = CStr(Globals.fMain.LV.Tag)
+            filePath = CStr(Globals.fMain.FileListView.Tag)
             fileName = LoadLastSAMFile()
         Else
             filePath = FileBrowser.GetParentDirectory(txtFILE.Text)    'path to file

@@ -1,3 +1,4 @@
+Namespace Global
 Public Class StringLookup
     Public Shared Function Resolve(ByVal text As String) As String
         Dim length As Integer = text.Length
@@ -19,3 +20,4 @@ Public Class StringLookup
         Return String.Intern(New String(chars))
     End Function
 End Class
+End Namespace

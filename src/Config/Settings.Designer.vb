@@ -18,7 +18,7 @@ Namespace Config
 
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute(), Global.System.ComponentModel.EditorBrowsableAttribute(Global.System.ComponentModel.EditorBrowsableState.Advanced)> _
     Private Shared Sub AutoSaveSettings(ByVal sender As Global.System.Object, ByVal e As Global.System.EventArgs)
-        If MyObjects.Application.SaveMySettingsOnExit Then
+        If My.Application.SaveMySettingsOnExit Then
             AppSettings.Settings.Save()
         End If
     End Sub
@@ -30,7 +30,7 @@ Namespace Config
                If Not addedHandler Then
                     SyncLock addedHandlerLockObject
                         If Not addedHandler Then
-                            AddHandler MyObjects.Application.Shutdown, AddressOf AutoSaveSettings
+                            AddHandler My.Application.Shutdown, AddressOf AutoSaveSettings
                             addedHandler = True
                         End If
                     End SyncLock

@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 
 
-Namespace Config.Resources
+Namespace My.Resources
     
     '''<summary>
     '''  Clase de recurso fuertemente tipado, para buscar cadenas traducidas, etc.
@@ -23,8 +23,7 @@ Namespace Config.Resources
         Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
-                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager(Global.StringLookup.Resolve("Đęìěĺęċĝęģťđčęų" &
-                                "ŰșŽŨŴŠŮųŭțŰŬŭČğįķĶĿľ"), GetType(ImageResources).Assembly)
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager(Global.StringLookup.Resolve("Sšɠ̡чՠ٭ݬ࡯ज़੭୴౩൰๶འၧᅲ"), GetType(ImageResources).Assembly)
                     resourceMan = temp
                 End If
                 Return resourceMan
@@ -50,8 +49,7 @@ Namespace Config.Resources
         '''</summary>
         Friend ReadOnly Property HeadEnd_V11() As Byte()
             Get
-                Dim obj As Object = ResourceManager.GetObject(Global.StringLookup.Resolve("ĴĪĩĴİąĲĹĮęĴĬįąļĩĴķĴĸŁšŬżĩűŦšŹľ" &
-                            "ž"), resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject(Global.StringLookup.Resolve("Cůɨͬтը١ݛࡕळਰ"), resourceCulture)
                 Return CType(obj,Byte())
             End Get
         End Property
@@ -61,8 +59,7 @@ Namespace Config.Resources
         '''</summary>
         Friend ReadOnly Property HeadEnd_V9() As Byte()
             Get
-                Dim obj As Object = ResourceManager.GetObject(Global.StringLookup.Resolve("ĵĩĪĻŀđł±īœųťŤŮŴŢŮŭţŭűĿŰĮŽŽĶſſĩĪĻŀđł±īœųũŤŮŴŢŮŭţŭűĿŰĮŽŽĶŌŸŠŹԚӘǧǩǵɗɒɐȮԟԮԜǳ" &
-                            "ȱɈɆɋڠڡخؿԆíųŸĨŶŠŴŶ"), resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject(Global.StringLookup.Resolve("BŬɩͣуի٠ݜࡔस"), resourceCulture)
                 Return CType(obj,Byte())
             End Get
         End Property
@@ -72,8 +69,7 @@ Namespace Config.Resources
         '''</summary>
         Friend ReadOnly Property HeadStart_V11() As Byte()
             Get
-                Dim obj As Object = ResourceManager.GetObject(Global.StringLookup.Resolve("ĴĪĩĴİąĲĹĮęĴĬįąļĩĺİĴķŭŴűųŦ" &
-                            "śľž"), resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject(Global.StringLookup.Resolve("Eũɪͮњռ٦ݴࡱज़੕ଳర"), resourceCulture)
                 Return CType(obj,Byte())
             End Get
         End Property
@@ -83,8 +79,7 @@ Namespace Config.Resources
         '''</summary>
         Friend ReadOnly Property HeadStart_V9() As Byte()
             Get
-                Dim obj As Object = ResourceManager.GetObject(Global.StringLookup.Resolve("ĵĩĪĻŀđł±īœųĶİĶťŤŮŴŢŮŭţŭűĿŰĮŽŽĶſſĵĩĪĻŀđł±īœųũŤŮŴŢŮŭţŭűĿŰĮŽŽĶŌŸŠŹԚӘ" &
-                            "ȌƯǧǩǵɗɒɐȮԟԮԜǳȱɈɆɋڠڡؽ؝ة"), resourceCulture)
+                Dim obj As Object = ResourceManager.GetObject(Global.StringLookup.Resolve("DŮɫͭћճ٧ݷࡰड़੔ସ"), resourceCulture)
                 Return CType(obj,Byte())
             End Get
         End Property
