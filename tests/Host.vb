@@ -1,0 +1,19 @@
+' The test program. With no argument it runs the tests through xunit's console runner in this process,
+' so that the program under test sees no start argument of the runner's. With an argument it is the
+' program's start with that argument: the window opens, its rows are printed, Enter on the up row, the rows again.
+Friend Module Host
+    Function Main(args As String()) As Integer
+        Dim here As String = Path.GetDirectoryName(GetType(Host).Assembly.Location)
+        If args.Length = 0 Then
+            Return AppDomain.CurrentDomain.ExecuteAssembly(Path.Combine(here, "xunit.console.exe"), {GetType(Host).Assembly.Location, "-noshadow"})
+        End If
+        Dim f As New MainForm
+        WithDialogs(Sub() f.Show())
+        Console.WriteLine(String.Join("|", Names(f)))
+        f.FileListView.Items(0).Selected = True
+        Press(f, Keys.Enter)
+        Console.WriteLine(String.Join("|", Names(f)))
+        f.Close()
+        Return 0
+    End Function
+End Module
