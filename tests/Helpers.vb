@@ -3,13 +3,6 @@
 ' Starts the program's window as its own start does, and answers the modal boxes it opens.
 Friend Module Helpers
 
-    ' Settings go to a registry folder of the test run's own, never the user's.
-    Friend Sub UseOwnSettings()
-        If Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH") Is Nothing Then
-            Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", NewFolder())
-        End If
-    End Sub
-
     Friend Function NewFolder() As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "winpl-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
@@ -18,7 +11,6 @@ Friend Module Helpers
 
     ' MainForm shown: its Load runs Globals.Initialize with the working folder set to dir.
     Friend Function StartIn(dir As String) As MainForm
-        UseOwnSettings()
         SaveSetting(Globals.APP_NAME, Globals.SETT_STR, "Folder", dir & Path.DirectorySeparatorChar)
         Dim f As New MainForm
         f.Show()

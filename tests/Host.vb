@@ -5,6 +5,15 @@ Friend Module Host
     Function Main(args As String()) As Integer
         Dim here As String = Path.GetDirectoryName(GetType(Host).Assembly.Location)
         If args.Length = 0 Then
+            If Environment.GetEnvironmentVariable("WINPL_TEST_HOME") Is Nothing Then
+                ' Mono keeps settings under HOME: the tests run again with a HOME of their own, off the user's settings.
+                Dim info As New ProcessStartInfo("mono", Chr(34) & GetType(Host).Assembly.Location & Chr(34)) With {.UseShellExecute = False}
+                info.EnvironmentVariables("HOME") = NewFolder()
+                info.EnvironmentVariables("WINPL_TEST_HOME") = "1"
+                Dim p As Process = Process.Start(info)
+                p.WaitForExit()
+                Return p.ExitCode
+            End If
             Return AppDomain.CurrentDomain.ExecuteAssembly(Path.Combine(here, "xunit.console.exe"), {GetType(Host).Assembly.Location, "-noshadow"})
         End If
         Dim f As New MainForm
