@@ -91,7 +91,7 @@ Friend Class ArchiveFile
                     HeadSize = V11_HEAD_SIZE
                     VER_TXT = StringLookup.Resolve("3İ")
                 Case Else
-                    MsgBox(StringLookup.Resolve("") & Hex(Ver) & StringLookup.Resolve("("), MsgBoxStyle.Exclamation, StringLookup.Resolve("Rŭɭ͒э"))
+                    MsgBox("Not an archive, version " & Hex(Ver) & StringLookup.Resolve("("), MsgBoxStyle.Exclamation, StringLookup.Resolve("Rŭɭ͒э"))
                     Return False
             End Select
 
@@ -109,7 +109,7 @@ Friend Class ArchiveFile
             rHeadCrc = HexToInt(ba(26), ba(27))
 
             If headcrc <> rHeadCrc Then
-                MsgBox(StringLookup.Resolve(""), MsgBoxStyle.Exclamation, StringLookup.Resolve("Rŭɭ͒э"))
+                MsgBox("Header CRC error", MsgBoxStyle.Exclamation, StringLookup.Resolve("Rŭɭ͒э"))
             End If
 
             If Ver = VER_11 Then
@@ -122,7 +122,7 @@ Friend Class ArchiveFile
             Return True
 
         Catch ex As Exception
-            MsgBox(StringLookup.Resolve("") & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
         End Try
     End Function
 
@@ -235,9 +235,9 @@ Friend Class ArchiveFile
                     Loop
                 End If
             Loop
-            If CRCError Then MsgBox(StringLookup.Resolve(""), MsgBoxStyle.Exclamation, StringLookup.Resolve("Rŭɭ͒э"))
+            If CRCError Then MsgBox("CRC error in the marked entries", MsgBoxStyle.Exclamation, StringLookup.Resolve("Rŭɭ͒э"))
         Catch ex As Exception
-            MsgBox(StringLookup.Resolve("") & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
         End Try
 
     End Sub
@@ -302,7 +302,7 @@ Friend Class ArchiveFile
                     HeadSize = 30
                     ba = ImageResources.HeadEnd_V9
                 Case VER_11
-                    HeadSize = V11_HEAD_SIZE
+                    HeadSize = V11_FOOT_SIZE
                     ba = ImageResources.HeadEnd_V11
             End Select
 
@@ -319,7 +319,7 @@ Friend Class ArchiveFile
             OpenArchive(FileName)
             Globals.fMain.UpdateStatus()
         Catch ex As Exception
-            MsgBox(If(CreateBak, StringLookup.Resolve(""), StringLookup.Resolve("")) & StringLookup.Resolve(vbVerticalTab) & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
+            MsgBox(If(CreateBak, "Defrag failed", "Delete failed") & StringLookup.Resolve(vbVerticalTab) & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
         Finally
             ReleaseBinRead()
             ReleaseBinWrite()
@@ -355,7 +355,7 @@ Friend Class ArchiveFile
                 br.BaseStream.Position = p.Offset
                 ba = br.ReadBytes(p.Size)
 
-                FileName = Path.GetFullPath(dPath & p.Name)
+                FileName = Path.GetFullPath(baseFull & p.Name)
                 If Not FileName.StartsWith(baseFull, StringComparison.OrdinalIgnoreCase) Then Continue For
 
                 CreateFolder(FileBrowser.GetParentDirectory(FileName))
@@ -364,7 +364,7 @@ Friend Class ArchiveFile
                 SetFileDate(FileName, p.Date)
             Next
         Catch ex As Exception
-            MsgBox(StringLookup.Resolve("") & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
         Finally
             ReleaseBinRead()
         End Try
@@ -529,7 +529,7 @@ Friend Class ArchiveFile
             Globals.SaveRecentFiles(FileName)
 
             If FileBrowser.FileExistsOrReport(FileName, False) Then
-                If MsgBox(StringLookup.Resolve(""), MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then Return False
+                If MsgBox(FileName & " exists. Overwrite?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then Return False
                 File.Delete(FileName)
             End If
 
@@ -589,7 +589,7 @@ Friend Class ArchiveFile
                     HeadSize = 30
                     ba = ImageResources.HeadEnd_V9
                 Case VER_11
-                    HeadSize = V11_HEAD_SIZE
+                    HeadSize = V11_FOOT_SIZE
                     ba = ImageResources.HeadEnd_V11
             End Select
 
@@ -600,7 +600,7 @@ Friend Class ArchiveFile
             FileBrowser.ListDirectory(StringLookup.Resolve(""), FileName)
 
         Catch ex As Exception
-            MsgBox(StringLookup.Resolve("") & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
+            MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
         Finally
             ReleaseBinRead()
             ReleaseBinWrite()
@@ -645,7 +645,7 @@ Friend Class ArchiveFile
         Try
             File.SetLastWriteTime(Path, Dat)
         Catch ex As Exception
-            MsgBox(StringLookup.Resolve("") & Path & StringLookup.Resolve("") & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
+            MsgBox("Error: " & Path & vbCr & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
         End Try
 
     End Sub
@@ -655,7 +655,7 @@ Friend Class ArchiveFile
             Directory.CreateDirectory(Path)
             Return True
         Catch ex As Exception
-            MsgBox(StringLookup.Resolve("") & Path & StringLookup.Resolve("") & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
+            MsgBox("Error: " & Path & vbCr & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
         End Try
 
     End Function
@@ -714,7 +714,7 @@ Friend Class ArchiveFile
 
         Dim pct As Integer = CInt(HeadSize * 100 / FileSize)
 
-        MsgBox(StringLookup.Resolve("") & FileName & StringLookup.Resolve("") & FileSize.ToString(Globals.FMT_SIZE) & StringLookup.Resolve("") & FileDate & StringLookup.Resolve("") & VER_TXT & StringLookup.Resolve("") & CPage & StringLookup.Resolve("") & LibCnt.ToString(Globals.FMT_SIZE) & StringLookup.Resolve("") & LibSize.ToString(Globals.FMT_SIZE) & StringLookup.Resolve("") & HeadSize & StringLookup.Resolve("") & pct & StringLookup.Resolve("'Ĩ"), MsgBoxStyle.Information)
+        MsgBox("File: " & FileName & vbCr & "Size: " & FileSize.ToString(Globals.FMT_SIZE) & vbCr & "Date: " & FileDate & vbCr & "Version: " & VER_TXT & vbCr & "Code page: " & CPage & vbCr & "Entries: " & LibCnt.ToString(Globals.FMT_SIZE) & vbCr & "Total size: " & LibSize.ToString(Globals.FMT_SIZE) & vbCr & "Unused: " & HeadSize & " bytes, " & pct & StringLookup.Resolve("'Ĩ"), MsgBoxStyle.Information)
     End Sub
 
     Public Function ReadFixedString(ByVal p As Integer, ByVal count As Integer) As String

@@ -27,7 +27,8 @@ Module FileBrowser
     'Opens PLM Playlist into Library variable and shows media files in Main Window
     Friend Sub TryLoadLibrary(ByVal fileName As String)
         library = New ArchiveFile
-        If library.CreateArchive(fileName) = False Then library = Nothing
+        library.CreateArchive(fileName)
+        library = Nothing
         fMain.UpdateStatus()
     End Sub
 

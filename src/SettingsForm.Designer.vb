@@ -77,7 +77,7 @@ Partial Class SettingsForm
         '
         Me.cmbVER.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cmbVER.FormattingEnabled = True
-        Me.cmbVER.Items.AddRange(New Object() {"8", "3.2.1"})
+        Me.cmbVER.Items.AddRange(New Object() {StringLookup.Resolve("8"), StringLookup.Resolve("3İ")})
         Me.cmbVER.Location = New System.Drawing.Point(12, 65)
         Me.cmbVER.Name = "cmbVER"
         Me.cmbVER.Size = New System.Drawing.Size(57, 21)

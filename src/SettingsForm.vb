@@ -50,7 +50,7 @@ Friend Class SettingsForm
         End If
 
         txtFILE.Text = sFile & LoadLastSAMFile()
-        cmbVER.Text = GetSetting("WinPL", "Sam", "Ver", "3.2.1")
+        cmbVER.Text = GetSetting("WinPL", "Sam", "Ver", StringLookup.Resolve("3İ"))
 
     End Sub
 

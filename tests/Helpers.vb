@@ -19,14 +19,16 @@ Friend Module Helpers
     End Function
 
     ' Runs action; each modal window it opens is handed to handle (default: closed with OK).
-    ' Returns the captions of the windows seen.
+    ' Returns the texts of the message boxes seen.
     Friend Function WithDialogs(action As Action, Optional handle As Action(Of Form) = Nothing) As List(Of String)
         Dim seen As New List(Of String)
+        Dim handled As New HashSet(Of Form)
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick, Sub()
                                For Each frm As Form In Application.OpenForms
-                                   If frm.Modal AndAlso frm.Visible AndAlso Not seen.Contains(frm.GetHashCode() & "") Then
-                                       seen.Add(frm.GetHashCode() & "")
+                                   If frm.Modal AndAlso frm.Visible AndAlso handled.Add(frm) Then
+                                       Dim text = frm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                       If text IsNot Nothing Then seen.Add(CStr(text.GetValue(frm)))
                                        If handle Is Nothing Then frm.DialogResult = DialogResult.OK Else handle(frm)
                                        Exit For
                                    End If
@@ -42,6 +44,41 @@ Friend Module Helpers
         Return seen
     End Function
 
+    Friend Sub SelectRows(f As MainForm, ParamArray rows As String())
+        For Each item As ListViewItem In f.FileListView.Items
+            item.Selected = rows.Contains(item.Text)
+        Next
+    End Sub
+
+    ' Toolbar Add with the rows selected; the dialog gets the file name and the version at index ver;
+    ' a question (overwrite) is answered with answer.
+    Friend Function AddArchive(f As MainForm, target As String, ver As Integer, answer As DialogResult, ParamArray rows As String()) As List(Of String)
+        SelectRows(f, rows)
+        Return WithDialogs(Sub() f.tsbADD.PerformClick(),
+                           Sub(frm)
+                               Dim dialog = TryCast(frm, SettingsForm)
+                               If dialog Is Nothing Then frm.DialogResult = answer : Return
+                               dialog.txtFILE.Text = target
+                               dialog.cmbVER.SelectedIndex = ver
+                               dialog.cmdOK.PerformClick()
+                           End Sub)
+    End Function
+
+    ' A folder with three files (one of 1000 bytes), listed in a started window.
+    Friend Function StartWithFiles(ByRef dir As String) As MainForm
+        dir = NewFolder()
+        File.WriteAllText(Path.Combine(dir, "a.txt"), "alpha")
+        File.WriteAllBytes(Path.Combine(dir, "b.bin"), Enumerable.Range(0, 1000).Select(Function(i) CByte(i Mod 251)).ToArray())
+        File.WriteAllText(Path.Combine(dir, "c.txt"), "")
+        File.SetLastWriteTime(Path.Combine(dir, "a.txt"), New Date(2020, 5, 6, 7, 8, 10))
+        Return StartIn(dir)
+    End Function
+
+    Friend Function Open(f As MainForm, archive As String) As List(Of String)
+        SelectRows(f, Path.GetFileName(archive))
+        Return WithDialogs(Sub() Press(f, Keys.Enter))
+    End Function
+
     ' A key pressed in the list, as the list's KeyDown handler gets it.
     Friend Sub Press(f As MainForm, key As Keys)
         GetType(MainForm).GetMethod("lvwKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.FileListView, New KeyEventArgs(key)})
@@ -49,5 +86,10 @@ Friend Module Helpers
 
     Friend Function Names(f As MainForm) As List(Of String)
         Return f.FileListView.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToList()
+    End Function
+
+    ' The rows after the up row, in name order (a folder lists its files in the file system's order).
+    Friend Function Entries(f As MainForm) As List(Of String)
+        Return Names(f).Skip(1).OrderBy(Function(n) n, StringComparer.Ordinal).ToList()
     End Function
 End Module
