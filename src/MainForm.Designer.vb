@@ -130,7 +130,7 @@ Partial Class MainForm
         Me.tsbEXTRACT.Name = ""
         Me.tsbEXTRACT.Padding = New System.Windows.Forms.Padding(20, 0, 0, 0)
         Me.tsbEXTRACT.Size = New System.Drawing.Size(72, 67)
-        Me.tsbEXTRACT.Text = ""
+        Me.tsbEXTRACT.Text = "Extract"
         Me.tsbEXTRACT.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.tsbEXTRACT.ToolTipText = ""
         '
@@ -154,7 +154,7 @@ Partial Class MainForm
         Me.tsbDELETE.Name = ""
         Me.tsbDELETE.Padding = New System.Windows.Forms.Padding(20, 0, 0, 0)
         Me.tsbDELETE.Size = New System.Drawing.Size(72, 67)
-        Me.tsbDELETE.Text = ""
+        Me.tsbDELETE.Text = "Delete"
         Me.tsbDELETE.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.tsbDELETE.ToolTipText = ""
         '
@@ -177,7 +177,7 @@ Partial Class MainForm
         Me.tsbDEFRAG.ImageTransparentColor = System.Drawing.Color.Magenta
         Me.tsbDEFRAG.Name = ""
         Me.tsbDEFRAG.Size = New System.Drawing.Size(74, 67)
-        Me.tsbDEFRAG.Text = ""
+        Me.tsbDEFRAG.Text = "Defrag"
         Me.tsbDEFRAG.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.tsbDEFRAG.ToolTipText = ""
         '
@@ -215,7 +215,7 @@ Partial Class MainForm
         Me.mnuOpen.Name = ""
         Me.mnuOpen.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.O), System.Windows.Forms.Keys)
         Me.mnuOpen.Size = New System.Drawing.Size(185, 22)
-        Me.mnuOpen.Text = ""
+        Me.mnuOpen.Text = "Open..."
         '
         'mnuSaveReport
         '
@@ -274,7 +274,7 @@ Partial Class MainForm
         Me.mnuPrev.Name = ""
         Me.mnuPrev.ShortcutKeys = CType((System.Windows.Forms.Keys.Shift Or System.Windows.Forms.Keys.F3), System.Windows.Forms.Keys)
         Me.mnuPrev.Size = New System.Drawing.Size(195, 22)
-        Me.mnuPrev.Text = ""
+        Me.mnuPrev.Text = "Find Previous"
         '
         'EditSeparator
         '
@@ -286,25 +286,25 @@ Partial Class MainForm
         Me.mnuSelectAll.Name = ""
         Me.mnuSelectAll.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.A), System.Windows.Forms.Keys)
         Me.mnuSelectAll.Size = New System.Drawing.Size(195, 22)
-        Me.mnuSelectAll.Text = ""
+        Me.mnuSelectAll.Text = "Select All"
         '
         'mnuSelectGroup
         '
         Me.mnuSelectGroup.Name = ""
         Me.mnuSelectGroup.Size = New System.Drawing.Size(195, 22)
-        Me.mnuSelectGroup.Text = ""
+        Me.mnuSelectGroup.Text = "Select Group..."
         '
         'mnuUnselectGroup
         '
         Me.mnuUnselectGroup.Name = ""
         Me.mnuUnselectGroup.Size = New System.Drawing.Size(195, 22)
-        Me.mnuUnselectGroup.Text = ""
+        Me.mnuUnselectGroup.Text = "Unselect Group..."
         '
         'mnuInvertSelection
         '
         Me.mnuInvertSelection.Name = ""
         Me.mnuInvertSelection.Size = New System.Drawing.Size(195, 22)
-        Me.mnuInvertSelection.Text = ""
+        Me.mnuInvertSelection.Text = "Invert Selection"
         '
         'mnuCopySelection
         '
@@ -312,20 +312,20 @@ Partial Class MainForm
         Me.mnuCopySelection.Name = ""
         Me.mnuCopySelection.ShortcutKeys = CType((System.Windows.Forms.Keys.Control Or System.Windows.Forms.Keys.C), System.Windows.Forms.Keys)
         Me.mnuCopySelection.Size = New System.Drawing.Size(195, 22)
-        Me.mnuCopySelection.Text = ""
+        Me.mnuCopySelection.Text = "Copy Selection"
         '
         'mnuRefresh
         '
         Me.mnuRefresh.Name = ""
         Me.mnuRefresh.ShortcutKeys = System.Windows.Forms.Keys.F5
         Me.mnuRefresh.Size = New System.Drawing.Size(195, 22)
-        Me.mnuRefresh.Text = ""
+        Me.mnuRefresh.Text = "Refresh"
         '
         'mnuSettings
         '
         Me.mnuSettings.Name = ""
         Me.mnuSettings.Size = New System.Drawing.Size(61, 20)
-        Me.mnuSettings.Text = ""
+        Me.mnuSettings.Text = "Settings"
         '
         'mnuHelp
         '
@@ -339,21 +339,21 @@ Partial Class MainForm
         Me.mnuUpdate.Image = My.Resources.ImageResources.picUpdate
         Me.mnuUpdate.Name = ""
         Me.mnuUpdate.Size = New System.Drawing.Size(171, 22)
-        Me.mnuUpdate.Text = ""
+        Me.mnuUpdate.Text = "Check for Update"
         '
         'mnuHome
         '
         Me.mnuHome.Image = My.Resources.ImageResources.picHomePage
         Me.mnuHome.Name = ""
         Me.mnuHome.Size = New System.Drawing.Size(171, 22)
-        Me.mnuHome.Text = ""
+        Me.mnuHome.Text = "Home Page"
         '
         'mnuMail
         '
         Me.mnuMail.Image = My.Resources.ImageResources.picMail
         Me.mnuMail.Name = ""
         Me.mnuMail.Size = New System.Drawing.Size(171, 22)
-        Me.mnuMail.Text = ""
+        Me.mnuMail.Text = "Mail"
         '
         'HelpSeparator
         '
@@ -365,7 +365,7 @@ Partial Class MainForm
         Me.mnuAbout.Image = My.Resources.ImageResources.picAbout
         Me.mnuAbout.Name = ""
         Me.mnuAbout.Size = New System.Drawing.Size(171, 22)
-        Me.mnuAbout.Text = ""
+        Me.mnuAbout.Text = "About"
         '
         'FileListView
         '
@@ -395,12 +395,12 @@ Partial Class MainForm
         '
         'colFileTime
         '
-        Me.colFileTime.Text = ""
+        Me.colFileTime.Text = "File Date"
         Me.colFileTime.Width = 120
         '
         'colArchTime
         '
-        Me.colArchTime.Text = ""
+        Me.colArchTime.Text = "Packed"
         Me.colArchTime.Width = 120
         '
         'IL

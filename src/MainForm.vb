@@ -60,14 +60,14 @@ Partial Friend Class MainForm
         Dim lenStamp As Integer = Now.ToString(FMT_DATE).Length
         Dim dd As Integer
         If Not library Is Nothing Then
-            sText &= "" & library.FileName & """ĩ" & library.FileSize.ToString(FMT_SIZE) & "" & library.FileDate & "("
+            sText &= vbCrLf & library.FileName & """ĩ" & library.FileSize.ToString(FMT_SIZE) & " " & library.FileDate & "("
             dd = library.MaxFileLen
         Else
             dd = 40
         End If
 
-        sText &= vbTab & "ĉȏ̋" & "".PadRight(dd) & "WŪɸͤ".PadLeft(lenDate) & ""
-        sText &= StrDup(dd + lenDate + lenStamp + 2, ",") & ""
+        sText &= vbTab & "ĉȏ̋" & "".PadRight(dd) & "WŪɸͤ".PadLeft(lenDate) & vbCrLf
+        sText &= StrDup(dd + lenDate + lenStamp + 2, ",") & vbCrLf
 
         Dim fi As ListViewItem
         For Each fi In Me.FileListView.Items
@@ -80,10 +80,10 @@ Partial Friend Class MainForm
             Else
                 sText &= fi.SubItems(1).Text.PadLeft(lenDate)
             End If
-            sText &= """ġ" & fi.SubItems(2).Text & ""
+            sText &= """ġ" & fi.SubItems(2).Text & vbCrLf
         Next
 
-        If Not library Is Nothing Then sText &= "" & library.LibCnt.ToString(FMT_SIZE) & "" & library.LibSize.ToString(FMT_SIZE)
+        If Not library Is Nothing Then sText &= "Entries: " & library.LibCnt.ToString(FMT_SIZE) & ", total size: " & library.LibSize.ToString(FMT_SIZE) & vbCrLf
 
         FileBrowser.WriteTextFile(sFn, sText)
     End Sub
@@ -144,6 +144,14 @@ Partial Friend Class MainForm
 
     Private Sub mnuInvertSelection_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuInvertSelection.Click
         SelectAll(True)
+    End Sub
+
+    Private Sub mnuCopySelection_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuCopySelection.Click
+        Dim names As New List(Of String)
+        For Each li As ListViewItem In FileListView.SelectedItems
+            names.Add(li.Text)
+        Next
+        If names.Count > 0 Then Clipboard.SetText(String.Join(vbCrLf, names))
     End Sub
 
     Private Sub mnuRefresh_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuRefresh.Click
@@ -219,7 +227,7 @@ Partial Friend Class MainForm
             Case 1 ' файл
                 opt = FileIO.UIOption.AllDialogs
             Case Else
-                If MsgBox("" & CType(iSel, String) & "", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "") = MsgBoxResult.No Then Exit Sub
+                If MsgBox("Delete " & CType(iSel, String) & " items?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "") = MsgBoxResult.No Then Exit Sub
                 opt = FileIO.UIOption.OnlyErrorDialogs
         End Select
 
@@ -235,7 +243,7 @@ Partial Friend Class MainForm
             Dim fs As Globals.ListItemData = CType(li.Tag, Globals.ListItemData)
             Try
                 If fs.Kind = FileBrowser.ItemKind.File Or fs.Kind = FileBrowser.ItemKind.ArchFile Then
-                    My.Computer.FileSystem.DeleteFile(fs.FullPath, opt, FileIO.RecycleOption.SendToRecycleBin)
+                    FileIO.FileSystem.DeleteFile(fs.FullPath, opt, FileIO.RecycleOption.SendToRecycleBin)
                 ElseIf fs.Kind = FileBrowser.ItemKind.Dir Then
                     My.Computer.FileSystem.DeleteDirectory(fs.FullPath, opt, FileIO.RecycleOption.SendToRecycleBin)
                 End If
@@ -265,7 +273,7 @@ Partial Friend Class MainForm
         Dim sPath As String = "Rŭɭ͒э"
         Dim sFile As String = GetSetting(sPath, SETT_STR, "Mask", ")Ĭɱ")
 
-        Dim sMask As String = InputBox("", sPattern, sFile, -1, -1).Trim()
+        Dim sMask As String = InputBox("Mask:", sPattern, sFile, -1, -1).Trim()
         Select Case sMask
             Case "" : Exit Sub
         End Select
@@ -325,7 +333,7 @@ Partial Friend Class MainForm
     Private Sub FindItem(ByVal sPattern As String, Optional ByVal bForward As Boolean = True)
         If sPattern = "" Then
 
-            sPattern = InputBox("", "", "", -1, -1).Trim()
+            sPattern = InputBox("Find:", "", "", -1, -1).Trim()
             If sPattern = "" Then Exit Sub
 
             sSearchStr = sPattern
@@ -369,7 +377,7 @@ Partial Friend Class MainForm
             Exit Sub
         Next
 
-        MsgBox("" & sPattern, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, "Rŭɭ͒э")
+        MsgBox("Not found: " & sPattern, MsgBoxStyle.OkOnly Or MsgBoxStyle.Information, "Rŭɭ͒э")
         UpdateStatus()
     End Sub
 
@@ -526,7 +534,7 @@ Partial Friend Class MainForm
             End If
         Next
 
-        If iCntDirs > 0 Or iCntFiles > 0 Then ss = ""
+        If iCntDirs > 0 Or iCntFiles > 0 Then ss = "Selected: "
 
         Select Case iCntDirs
             Case Is <= 0
@@ -534,9 +542,9 @@ Partial Friend Class MainForm
                 ss &= iCntDirs
                 Select Case iCntDirs
                     Case 1
-                        ss &= ""
+                        ss &= " folder"
                     Case Else
-                        ss &= ""
+                        ss &= " folders"
                 End Select
                 Select Case iCntFiles
                     Case Is <= 0
@@ -547,11 +555,11 @@ Partial Friend Class MainForm
         Select Case iCntFiles
             Case Is <= 0
             Case Else
-                ss &= iSizFiles.ToString(FMT_SIZE) & "" & iCntFiles.ToString(FMT_SIZE)
+                ss &= iSizFiles.ToString(FMT_SIZE) & " bytes in " & iCntFiles.ToString(FMT_SIZE)
 
                 Select Case iCntFiles
                     Case 1 : ss &= "%ŢɪͮѤ"
-                    Case Else : ss &= ""
+                    Case Else : ss &= " files"
                 End Select
         End Select
 
@@ -560,7 +568,7 @@ Partial Friend Class MainForm
         If library Is Nothing Then
             Me.SB_Total.Text = CType(fMain.FileListView.Tag, String)
         Else
-            Me.SB_Total.Text = "RŪɰ͢Ѯԡ" & library.LibSize.ToString(FMT_SIZE) & "" & library.LibCnt.ToString(FMT_SIZE) & ""
+            Me.SB_Total.Text = "RŪɰ͢Ѯԡ" & library.LibSize.ToString(FMT_SIZE) & " bytes in " & library.LibCnt.ToString(FMT_SIZE) & " files"
             bEnbl = True
         End If
 

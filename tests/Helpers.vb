@@ -10,7 +10,9 @@ Friend Module Helpers
     End Function
 
     ' MainForm shown: its Load runs Globals.Initialize with the working folder set to dir.
+    ' As at a new start, no archive is open.
     Friend Function StartIn(dir As String) As MainForm
+        Globals.library = Nothing
         SaveSetting(Globals.APP_NAME, Globals.SETT_STR, "Folder", dir & Path.DirectorySeparatorChar)
         Dim f As New MainForm
         f.Show()
@@ -42,6 +44,25 @@ Friend Module Helpers
             t.Dispose()
         End Try
         Return seen
+    End Function
+
+    ' Fills an input box (the first text box of the window) and closes it with OK.
+    Friend Function Typing(text As String) As Action(Of Form)
+        Return Sub(frm)
+                   Dim stack As New Stack(Of Control)({frm})
+                   While stack.Count > 0
+                       Dim c As Control = stack.Pop()
+                       If TypeOf c Is TextBox Then c.Text = text : Exit While
+                       For Each child As Control In c.Controls
+                           stack.Push(child)
+                       Next
+                   End While
+                   frm.DialogResult = DialogResult.OK
+               End Sub
+    End Function
+
+    Friend Function Selected(f As MainForm) As List(Of String)
+        Return f.FileListView.SelectedItems.Cast(Of ListViewItem)().Select(Function(i) i.Text).OrderBy(Function(n) n, StringComparer.Ordinal).ToList()
     End Function
 
     Friend Sub SelectRows(f As MainForm, ParamArray rows As String())

@@ -1,0 +1,137 @@
+Public Class FolderTests
+    <Fact>
+    Public Sub EnterOpensAFolderAndTheUpRowComesBackWithItSelected()
+        Dim dir As String = NewFolder()
+        Directory.CreateDirectory(Path.Combine(dir, "sub"))
+        File.WriteAllText(Path.Combine(dir, "sub", "inner.txt"), "x")
+        File.WriteAllText(Path.Combine(dir, "packed" & FileBrowser.ProgID), "x")
+        Dim f As MainForm = StartIn(dir)
+        Assert.Equal(Drawing.Color.LightGreen, f.FileListView.FindItemWithText("packed").BackColor)
+        SelectRows(f, "sub")
+        Press(f, Keys.Enter)
+        Assert.Equal({"", "inner.txt"}, Names(f))
+        File.WriteAllText(Path.Combine(dir, "sub", "later.txt"), "x")
+        f.mnuRefresh.PerformClick()
+        Assert.Equal({"inner.txt", "later.txt"}, Entries(f))
+        SelectRows(f, "")
+        Press(f, Keys.Enter)
+        Assert.Equal({"sub"}, Selected(f))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RecentArchivesAreListedNewestFirstWithoutDuplicatesAndOpenOnClick()
+        Dim dir As String = NewFolder()
+        Dim f As MainForm = StartIn(dir)
+        Dim paths = Enumerable.Range(1, Globals.MRU_CNT + 1).Select(Function(i) WriteArchive(Path.Combine(dir, "r" & i & FileBrowser.ProgID), "e" & i & ".txt")).ToList()
+        For Each archive In paths
+            FileBrowser.OpenLibrary(archive)
+        Next
+        FileBrowser.OpenLibrary(paths(2))
+        File.Delete(paths(4))
+        FileBrowser.OpenLibrary(paths(1))
+        Dim items = f.mnuFile.DropDownItems.Cast(Of ToolStripItem)().ToList()
+        Dim recent = items.Skip(items.IndexOf(f.mnuMRU_Start) + 1).TakeWhile(Function(i) i IsNot f.mnuMRU_End).ToList()
+        Assert.Equal({paths(1), paths(2), paths(7), paths(6), paths(5), paths(3)}, recent.Select(Function(i) i.Text))
+        recent(1).PerformClick()
+        Assert.Equal({"", "e3.txt"}, Names(f))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub DeletingSeveralInAFolderAsksOnceThenRemovesFilesAndFolders()
+        Dim dir As String = NewFolder()
+        Directory.CreateDirectory(Path.Combine(dir, "sub"))
+        File.WriteAllText(Path.Combine(dir, "a.txt"), "x")
+        File.WriteAllText(Path.Combine(dir, "b.txt"), "x")
+        Dim f As MainForm = StartIn(dir)
+        SelectRows(f, "sub", "a.txt")
+        Assert.Equal({"Delete 2 items?"}, WithDialogs(Sub() Press(f, Keys.Delete), Sub(frm) frm.DialogResult = DialogResult.Yes))
+        Assert.Equal({"", "b.txt"}, Names(f))
+        Assert.False(Directory.Exists(Path.Combine(dir, "sub")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SaveReportWritesARowALineWithTheArchiveTotals()
+        Dim dir As String = NewFolder()
+        Dim f As MainForm = StartIn(dir)
+        FileBrowser.OpenLibrary(WriteArchive(Path.Combine(dir, "rep" & FileBrowser.ProgID), "one.txt", "two.txt"))
+        WithDialogs(Sub() f.mnuSaveReport.PerformClick(), Sub(frm) frm.AcceptButton.PerformClick())
+        f.Close()
+        Dim lines As String() = File.ReadAllLines(Path.Combine(dir, "rep"))
+        Assert.StartsWith("one.txt", lines(lines.Length - 3))
+        Assert.StartsWith("two.txt", lines(lines.Length - 2))
+        Assert.Equal("Entries: 2, total size: " & 24.ToString(Globals.FMT_SIZE), lines.Last())
+    End Sub
+
+    <Fact>
+    Public Sub FindSelectsTheNextAndPreviousRowContainingTheTextAndSaysWhenNone()
+        Dim dir As String = NewFolder()
+        For Each name In {"a1.txt", "b.txt", "a2.txt", "a3.txt"}
+            File.WriteAllText(Path.Combine(dir, name), "x")
+        Next
+        Dim f As MainForm = StartIn(dir)
+        Dim rows As List(Of String) = Names(f)
+        Dim matches = rows.Where(Function(n) n.StartsWith("a")).ToList()
+        Assert.Empty(WithDialogs(Sub() f.mnuFind.PerformClick(), Typing("a")))
+        Assert.Equal({matches(0)}, Selected(f))
+        f.mnuNext.PerformClick()
+        Assert.Equal({matches(1)}, Selected(f))
+        f.mnuPrev.PerformClick()
+        Assert.Equal({matches(0)}, Selected(f))
+        Assert.Equal({"Not found: zz"}, WithDialogs(Sub() f.mnuFind.PerformClick(), Typing("zz")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SelectionByAllInvertAndMaskNeverTakesTheUpRowAndCopiesNames()
+        Dim dir As String = NewFolder()
+        For Each name In {"a.txt", "b.txt", "c.bin"}
+            File.WriteAllText(Path.Combine(dir, name), "x")
+        Next
+        Dim f As MainForm = StartIn(dir)
+        f.mnuSelectAll.PerformClick()
+        Assert.Equal({"a.txt", "b.txt", "c.bin"}, Selected(f))
+        SelectRows(f, "", "a.txt")
+        Press(f, Keys.Multiply)
+        Assert.Equal({"b.txt", "c.bin"}, Selected(f))
+        SelectRows(f, "")
+        WithDialogs(Sub() Press(f, Keys.Add), Typing("*"))
+        Assert.Equal({"a.txt", "b.txt", "c.bin"}, Selected(f))
+        WithDialogs(Sub() Press(f, Keys.Subtract), Typing("*.txt"))
+        Assert.Equal({"c.bin"}, Selected(f))
+        Dim remembered As String = Nothing
+        WithDialogs(Sub() Press(f, Keys.Add), Sub(frm)
+                                                   remembered = frm.Controls.OfType(Of TextBox)().Single().Text
+                                                   frm.DialogResult = DialogResult.Cancel
+                                               End Sub)
+        Assert.Equal("*.txt", remembered)
+        f.mnuCopySelection.PerformClick()
+        Assert.Equal("c.bin", Clipboard.GetText())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub StatusShowsTheSelectionAndArchiveActionsOnlyWhileAnArchiveIsOpen()
+        Dim dir As String = Nothing
+        Dim f As MainForm = StartWithFiles(dir)
+        SelectRows(f, "a.txt", "b.bin")
+        Assert.Equal("Selected: " & 1005.ToString(Globals.FMT_SIZE) & " bytes in 2 files", f.SB_Select.Text)
+        Assert.StartsWith(dir, f.SB_Total.Text)
+        Assert.False(f.tsbEXTRACT.Enabled Or f.tsbINFO.Enabled Or f.tsbDEFRAG.Enabled)
+        FileBrowser.OpenLibrary(WriteArchive(Path.Combine(dir, "s" & FileBrowser.ProgID), "one.txt", "two.txt"))
+        Assert.True(f.tsbEXTRACT.Enabled And f.tsbINFO.Enabled And f.tsbDEFRAG.Enabled And Not f.tsbADD.Enabled)
+        Assert.EndsWith(24.ToString(Globals.FMT_SIZE) & " bytes in 2 files", f.SB_Total.Text)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ExitClosesTheWindowAndSavesItsPlace()
+        Dim f As MainForm = StartIn(NewFolder())
+        SaveSetting(Globals.APP_NAME, Globals.SETT_STR, "WindowState", "")
+        f.tsbEXIT.PerformClick()
+        Assert.True(f.IsDisposed)
+        Assert.NotEqual("", GetSetting(Globals.APP_NAME, Globals.SETT_STR, "WindowState", ""))
+    End Sub
+End Class
