@@ -144,7 +144,7 @@ Partial Module Globals
 
   '-----------------------------------------------------------------------------
   Friend Sub ShowAbout()
-    Dim version As String = GetOnlineVersion("")
+    Dim version As String = GetOnlineVersion(GetSetting(APP_NAME, SETT_STR, "UpdateURL", APP_WWW))
     MsgBox("WinPL" & " " & APP_VER & vbCr & vbCr & version, MsgBoxStyle.Information, APP_NAME)
   End Sub
 

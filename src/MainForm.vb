@@ -180,7 +180,7 @@ Partial Friend Class MainForm
     ''' Открывает домашнюю страницу
     ''' </summary>
     Private Sub mnuHome_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHome.Click
-        Process.Start("")
+        Process.Start(APP_WWW)
     End Sub
 
     ''' <summary>
@@ -188,7 +188,7 @@ Partial Friend Class MainForm
     ''' </summary>
     Private Sub mnuMail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuMail.Click
         Try
-            Process.Start("")
+            Process.Start("mailto:" & MAIL)
         Catch ex As System.Exception
             MsgBox("" & ex.Message, MsgBoxStyle.Exclamation, "Rŭɭ͒э")
         End Try
@@ -198,7 +198,7 @@ Partial Friend Class MainForm
     ''' Показывает информацию о программе
     ''' </summary>
     Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
-        Dim sBuildDate As String = Format(DateAdd(Microsoft.VisualBasic.DateInterval.Day, My.Application.Info.Version.Build, New Date(2000, 1, 1)), "e")
+        Dim sBuildDate As String = Format(DateAdd(Microsoft.VisualBasic.DateInterval.Day, My.Application.Info.Version.Build, New Date(2000, 1, 1)), StringLookup.Resolve("e"))
         Dim sBuildTime As String = Format(DateAdd(Microsoft.VisualBasic.DateInterval.Second, My.Application.Info.Version.Revision * 2, New Date(2000, 1, 1)), "u")
 
         MsgBox("" & APP_VER & """ĩ" & sBuildDate & "!" & sBuildTime & "" & Strings.Right(sBuildDate, 4) & "#ňɑ" _
