@@ -1,8 +1,4 @@
 Public Class ArchiveTests
-    Private Function Target(dir As String, name As String) As String
-        Return Path.Combine(dir, name & FileBrowser.ProgID)
-    End Function
-
     Private Function Info(f As MainForm) As String
         Return WithDialogs(Sub() f.tsbINFO.PerformClick()).Single()
     End Function

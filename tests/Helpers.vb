@@ -3,6 +3,11 @@
 ' Starts the program's window as its own start does, and answers the modal boxes it opens.
 Friend Module Helpers
 
+    ' The path of an archive named name in dir, with the extension the program marks as an archive.
+    Friend Function Target(dir As String, name As String) As String
+        Return Path.Combine(dir, name & FileBrowser.ProgID)
+    End Function
+
     Friend Function NewFolder() As String
         Dim dir As String = Path.Combine(Path.GetTempPath(), "winpl-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)

@@ -16,7 +16,7 @@ Public Class StartTests
     Public Sub StartWithAnArchiveListsItsEntriesAndUpLeadsToTheFolder()
         Dim dir As String = NewFolder()
         SaveSetting(Globals.APP_NAME, Globals.SETT_STR, "Folder", dir & Path.DirectorySeparatorChar)
-        Dim archive As String = WriteArchive(Path.Combine(dir, "two" & FileBrowser.ProgID), "one.txt", "two.txt")
+        Dim archive As String = WriteArchive(Target(dir, "two"), "one.txt", "two.txt")
         Dim info As New ProcessStartInfo("mono", Chr(34) & GetType(Host).Assembly.Location & Chr(34) & " " & archive)
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
