@@ -78,7 +78,7 @@ Module FileBrowser
             dirPath = CStr(fMain.FileListView.Tag)
             If dirPath = "" Then Exit Sub
         Else
-            If Not dirPath.EndsWith(StringLookup.Resolve("]")) Then dirPath &= StringLookup.Resolve("]")
+            If Not dirPath.EndsWith(StringLookup.Resolve("]")) AndAlso Not dirPath.EndsWith(Path.DirectorySeparatorChar) Then dirPath &= StringLookup.Resolve("]")
             SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "Folder", dirPath)
             fMain.FileListView.Tag = dirPath
         End If

@@ -20,6 +20,27 @@ Public Class FolderTests
     End Sub
 
     <Fact>
+    Public Sub UpReachesTheRootThenTheDrivesAndTheDriveListsTheRootAgain()
+        Dim dir As String = NewFolder()
+        Dim root As String = Path.GetPathRoot(dir)
+        Dim rootEntries = Directory.GetFileSystemEntries(root).Select(Function(e) Path.GetFileName(e)).OrderBy(Function(n) n, StringComparer.Ordinal).ToList()
+        Dim f As MainForm = StartIn(dir)
+        Do
+            SelectRows(f, "")
+            Press(f, Keys.Enter)
+        Loop Until CStr(f.FileListView.Tag) = root OrElse CStr(f.FileListView.Tag) = ""
+        Assert.Equal(root, CStr(f.FileListView.Tag))
+        Assert.Equal(rootEntries, Entries(f))
+        SelectRows(f, "")
+        Press(f, Keys.Enter)
+        Assert.Equal("", CStr(f.FileListView.Tag))
+        Assert.Equal(1, f.FileListView.SelectedItems.Count)
+        Press(f, Keys.Enter)
+        Assert.Equal(rootEntries, Entries(f))
+        f.Close()
+    End Sub
+
+    <Fact>
     Public Sub RecentArchivesAreListedNewestFirstWithoutDuplicatesAndOpenOnClick()
         Dim dir As String = NewFolder()
         Dim f As MainForm = StartIn(dir)
