@@ -3,6 +3,14 @@ Public Class ArchiveTests
         Return WithDialogs(Sub() f.tsbINFO.PerformClick()).Single()
     End Function
 
+    ' The files of StartWithFiles listed, rows of them added to the archive "new" of the version at index ver, and opened.
+    Private Function StartInNewArchive(ByRef dir As String, ver As Integer, ParamArray rows As String()) As MainForm
+        Dim f As MainForm = StartWithFiles(dir)
+        AddArchive(f, Target(dir, "new"), ver, DialogResult.OK, rows)
+        Open(f, Target(dir, "new"))
+        Return f
+    End Function
+
     <Fact>
     Public Sub AddCreatesAnArchiveThatOpensWithEveryEntryInEitherVersion()
         For ver As Integer = 0 To 1
@@ -28,9 +36,7 @@ Public Class ArchiveTests
     <Fact>
     Public Sub InfoOfAFreshArchiveShowsNoUnusedBytes()
         Dim dir As String = Nothing
-        Dim f As MainForm = StartWithFiles(dir)
-        AddArchive(f, Target(dir, "new"), 1, DialogResult.OK, "a.txt", "b.bin")
-        Open(f, Target(dir, "new"))
+        Dim f As MainForm = StartInNewArchive(dir, 1, "a.txt", "b.bin")
         Dim text As String = Info(f)
         f.Close()
         Assert.Contains("Entries: 2", text)
@@ -40,9 +46,7 @@ Public Class ArchiveTests
     <Fact>
     Public Sub ExtractWritesEachSelectedEntryWithItsContentAndDate()
         Dim dir As String = Nothing
-        Dim f As MainForm = StartWithFiles(dir)
-        AddArchive(f, Target(dir, "new"), 0, DialogResult.OK, "a.txt", "b.bin")
-        Open(f, Target(dir, "new"))
+        Dim f As MainForm = StartInNewArchive(dir, 0, "a.txt", "b.bin")
         Dim into As String = NewFolder()
         SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), Globals.SETT_STR, "DialogFolder", into)
         SelectRows(f, "a.txt", "b.bin")
@@ -56,9 +60,7 @@ Public Class ArchiveTests
     <Fact>
     Public Sub DeleteInsideRebuildsTheArchiveWithoutTheEntry()
         Dim dir As String = Nothing
-        Dim f As MainForm = StartWithFiles(dir)
-        AddArchive(f, Target(dir, "new"), 1, DialogResult.OK, "a.txt", "b.bin", "c.txt")
-        Open(f, Target(dir, "new"))
+        Dim f As MainForm = StartInNewArchive(dir, 1, "a.txt", "b.bin", "c.txt")
         SelectRows(f, "b.bin")
         Assert.Empty(WithDialogs(Sub() Press(f, Keys.Delete)))
         Assert.Equal({"a.txt", "c.txt"}, Entries(f))
@@ -70,9 +72,7 @@ Public Class ArchiveTests
     <Fact>
     Public Sub DefragRebuildsWithEveryEntry()
         Dim dir As String = Nothing
-        Dim f As MainForm = StartWithFiles(dir)
-        AddArchive(f, Target(dir, "new"), 0, DialogResult.OK, "a.txt", "b.bin", "c.txt")
-        Open(f, Target(dir, "new"))
+        Dim f As MainForm = StartInNewArchive(dir, 0, "a.txt", "b.bin", "c.txt")
         SelectRows(f, "a.txt")
         Assert.Empty(WithDialogs(Sub() f.tsbDEFRAG.PerformClick()))
         Assert.Equal({"a.txt", "b.bin", "c.txt"}, Entries(f))
