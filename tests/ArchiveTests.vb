@@ -81,7 +81,7 @@ Public Class ArchiveTests
     End Sub
 
     <Fact>
-    Public Sub ADirectoryCrossingA512ByteBlockReadsBackWhole()
+    Public Sub ADirectoryCrossingA512ByteBlockReadsBackWholeAndRebuildsSo()
         For ver As Integer = 0 To 1
             Dim dir As String = NewFolder()
             Dim rows As New List(Of String)
@@ -93,6 +93,9 @@ Public Class ArchiveTests
             AddArchive(f, Target(dir, "big"), ver, DialogResult.OK, rows.ToArray())
             Assert.Empty(Open(f, Target(dir, "big")))
             Assert.Equal(rows, Entries(f))
+            Assert.Contains("Unused: 0 bytes", Info(f))
+            SelectRows(f, rows(0))
+            Assert.Empty(WithDialogs(Sub() f.tsbDEFRAG.PerformClick()))
             Assert.Contains("Unused: 0 bytes", Info(f))
             f.Close()
             Assert.Contains(CByte(&HFE), File.ReadAllBytes(Target(dir, "big")).Skip(38 + 12))
