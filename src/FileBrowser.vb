@@ -104,7 +104,7 @@ Module FileBrowser
                     itemColor = System.Drawing.Color.Empty
                 End If
                 isSelected = (fileItem.FullName = selected)
-                AddListItem(kind, fileItem.Name, fileItem.FullName, CInt(fileItem.Length), fileItem.LastWriteTime, Nothing, 0, StringLookup.Resolve("bŪɮͤ"), isSelected, itemColor)
+                AddListItem(kind, fileItem.Name, fileItem.FullName, fileItem.Length, fileItem.LastWriteTime, Nothing, 0, StringLookup.Resolve("bŪɮͤ"), isSelected, itemColor)
             Next
             fMain.UpdateStatus()
         Catch exc As Exception

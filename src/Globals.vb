@@ -181,7 +181,7 @@ Partial Module Globals
   Friend Structure ListItemData
     Public Name As String
     Public FullPath As String
-    Public Size As Integer
+    Public Size As Long
     Public Offset As Integer
     Public OfsNew As Integer
     Public [Date] As Date
@@ -199,7 +199,7 @@ Partial Module Globals
 
   '-----------------------------------------------------------------------------
   Friend Sub AddListItem(ByVal kind As FileBrowser.ItemKind, ByVal itemName As String, ByVal fullPath As String,
-                ByVal itemSize As Integer, ByVal created As Date, ByVal modified As Date,
+                ByVal itemSize As Long, ByVal created As Date, ByVal modified As Date,
                 ByVal itemOffset As Integer, ByVal imageKey As String, ByVal selectItem As Boolean,
                 ByVal itemColor As Drawing.Color)
 

@@ -517,7 +517,7 @@ Partial Friend Class MainForm
         Dim bEnbl As Boolean
         Dim iCntFiles As Integer
         Dim iCntDirs As Integer
-        Dim iSizFiles As Integer
+        Dim iSizFiles As Long
         Dim ss As String = ""
 
         Dim sc As ListView.SelectedListViewItemCollection = fMain.FileListView.SelectedItems

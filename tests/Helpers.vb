@@ -100,6 +100,13 @@ Friend Module Helpers
         Return StartIn(dir)
     End Function
 
+    ' A file of length bytes that takes no room on the disk.
+    Friend Sub Sparse(fileName As String, length As Long)
+        Using s As New FileStream(fileName, FileMode.Create)
+            s.SetLength(length)
+        End Using
+    End Sub
+
     Friend Function Open(f As MainForm, archive As String) As List(Of String)
         SelectRows(f, Path.GetFileName(archive))
         Return WithDialogs(Sub() Press(f, Keys.Enter))
