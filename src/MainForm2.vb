@@ -39,38 +39,37 @@ Class MainForm2
         Dim fCreate As Boolean = AssociationCheckBox.Checked And Not fChk
 
         If fCreate Then
-            Me.SetAssociation(True, sId, 1)
-            Return True
+            Return Me.SetAssociation(True, sId, 1)
         End If
 
         Dim fDelete As Boolean = Not AssociationCheckBox.Checked And fChk
 
         If fDelete Then
-            Me.SetAssociation(False, sId, 0)
-            Return True
+            Return Me.SetAssociation(False, sId, 0)
         End If
     End Function
 
     ' --- FUNCIONES DE RUTINA --------------------------------------------------------------------------------
 
-    Friend Sub SetAssociation(ByVal mAction As Boolean, ByVal sId As String, Optional ByVal iIcons As Integer = 0)
+    Friend Function SetAssociation(ByVal mAction As Boolean, ByVal sId As String, Optional ByVal iIcons As Integer = 0) As Boolean
 
         Try
             If mAction = True Then
-                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, sId, vbNullString, SETT_APP & sId)
-                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, SETT_APP & sId & "\DefaultIcon", vbNullString, Application.StartupPath & "\WinPL.exe")
-                WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, SETT_APP & sId & "\Shell\Open\Command", vbNullString, Application.StartupPath & "\WinPL.exe %1 " & iIcons)
+                Return WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, sId, vbNullString, SETT_APP & sId) AndAlso
+                    WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, SETT_APP & sId & "\DefaultIcon", vbNullString, Application.StartupPath & "\WinPL.exe") AndAlso
+                    WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, SETT_APP & sId & "\Shell\Open\Command", vbNullString, Application.StartupPath & "\WinPL.exe %1 " & iIcons)
 
             Else
                 Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(SETT_APP & sId)
                 Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(sId)
             End If
+            Return True
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, SETT_APP)
         End Try
 
 
-    End Sub
+    End Function
 
     Friend Function IsAssociated(ByVal sId As String) As Boolean
         Dim keyTemp As RegistryKey
@@ -123,7 +122,8 @@ Class MainForm2
             keyTry.Close()
             WriteRegistryValue = True
 
-        Catch
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, SETT_APP)
         End Try
     End Function
 

@@ -6,9 +6,11 @@ Friend Module Host
         Dim here As String = Path.GetDirectoryName(GetType(Host).Assembly.Location)
         If args.Length = 0 Then
             If Environment.GetEnvironmentVariable("WINPL_TEST_HOME") Is Nothing Then
-                ' Mono keeps settings under HOME: the tests run again with a HOME of their own, off the user's settings.
+                ' Mono keeps settings under HOME, and the classes root under MONO_REGISTRY_PATH: the tests run again
+                ' with folders of their own for both, off the user's settings and the machine's registry.
                 Dim info As New ProcessStartInfo("mono", Chr(34) & GetType(Host).Assembly.Location & Chr(34)) With {.UseShellExecute = False}
                 info.EnvironmentVariables("HOME") = NewFolder()
+                info.EnvironmentVariables("MONO_REGISTRY_PATH") = NewFolder()
                 info.EnvironmentVariables("WINPL_TEST_HOME") = "1"
                 Dim p As Process = Process.Start(info)
                 p.WaitForExit()

@@ -1,12 +1,14 @@
 Public Class SettingsTests
-    Private Function Dialog(f As MainForm, association As Boolean, position As Boolean) As Boolean
+    ' Settings opened, its boxes set and saved; boxes gets the texts of the messages it shows.
+    Private Function Dialog(f As MainForm, association As Boolean, position As Boolean, Optional ByRef boxes As List(Of String) = Nothing) As Boolean
         Dim shown As Boolean
-        WithDialogs(Sub() f.mnuSettings.PerformClick(), Sub(frm)
-                                                            Dim settings = CType(frm, MainForm2)
+        boxes = WithDialogs(Sub() f.mnuSettings.PerformClick(), Sub(frm)
+                                                            Dim settings = TryCast(frm, MainForm2)
+                                                            If settings Is Nothing Then frm.DialogResult = DialogResult.OK : Return
                                                             shown = settings.AssociationCheckBox.Checked
                                                             settings.AssociationCheckBox.Checked = association
                                                             settings.chkPosition.Checked = position
-                                                            settings.cmdSAVE.PerformClick()
+                                                            settings.BeginInvoke(New Action(AddressOf settings.cmdSAVE.PerformClick))
                                                         End Sub)
         Return shown
     End Function
@@ -24,6 +26,25 @@ Public Class SettingsTests
         Finally
             f.Close()
             SaveSetting(Globals.APP_NAME, Globals.SETT_APP, "SavePosition", "0")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnAssociationThatCannotBeWrittenIsReportedAndNotTakenAsMade()
+        ' A file where the registry keeps the extension's key: the key cannot be created.
+        Dim blocker As String = Path.Combine(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "ClassesRoot", FileBrowser.ProgID)
+        Directory.CreateDirectory(Path.GetDirectoryName(blocker))
+        File.WriteAllText(blocker, "")
+        Dim f As MainForm = StartIn(NewFolder())
+        Try
+            Dim boxes As List(Of String) = Nothing
+            Dialog(f, True, False, boxes)
+            Assert.Single(boxes)
+            Assert.Null(Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(Globals.SETT_APP & FileBrowser.ProgID))
+        Finally
+            f.Close()
+            File.Delete(blocker)
+            Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(Globals.SETT_APP & FileBrowser.ProgID, False)
         End Try
     End Sub
 End Class
