@@ -57,7 +57,7 @@ Class MainForm2
             If mAction = True Then
                 Return WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, sId, vbNullString, SETT_APP & sId) AndAlso
                     WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, SETT_APP & sId & "\DefaultIcon", vbNullString, Application.StartupPath & "\WinPL.exe") AndAlso
-                    WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, SETT_APP & sId & "\Shell\Open\Command", vbNullString, Application.StartupPath & "\WinPL.exe %1 " & iIcons)
+                    WriteRegistryValue(Microsoft.Win32.Registry.ClassesRoot, SETT_APP & sId & "\Shell\Open\Command", vbNullString, """" & Application.StartupPath & "\WinPL.exe"" ""%1"" " & iIcons)
 
             Else
                 Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(SETT_APP & sId)

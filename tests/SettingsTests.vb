@@ -19,6 +19,8 @@ Public Class SettingsTests
         Try
             Dim before As Boolean = Dialog(f, True, True)
             Assert.NotNull(Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(FileBrowser.ProgID))
+            Dim command As Object = Microsoft.Win32.Registry.GetValue(Microsoft.Win32.Registry.ClassesRoot.Name & "\" & Globals.SETT_APP & FileBrowser.ProgID & "\Shell\Open\Command", "", Nothing)
+            Assert.Equal("""" & Application.StartupPath & "\WinPL.exe"" ""%1"" 1", command)
             Assert.True(Dialog(f, False, True))
             Assert.Null(Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(FileBrowser.ProgID))
             Assert.False(Dialog(f, before, True))
