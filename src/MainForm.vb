@@ -351,7 +351,7 @@ Partial Friend Class MainForm
             iStart = sc(0).Index
             sc(0).Selected = False
         ElseIf bForward Then
-            iStart = 0
+            iStart = -1
         Else
             iStart = Me.FileListView.Items.Count
         End If
