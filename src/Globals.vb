@@ -156,7 +156,6 @@ Partial Module Globals
 
     Try
       Dim page As String = client.DownloadString(url)
-      client.Dispose()
 
       Dim marker As String = ""
       Dim startPos As Integer = InStr(page, marker)
@@ -169,6 +168,8 @@ Partial Module Globals
       End If
     Catch ex As Exception
       MsgBox("Error Download version" & vbCr & url & vbCr & ex.Message, MsgBoxStyle.Exclamation, APP_NAME)
+    Finally
+      client.Dispose()
     End Try
 
     Return GetOnlineVersion
@@ -218,8 +219,8 @@ Partial Module Globals
       If itemColor <> Drawing.Color.Empty Then .BackColor = itemColor
       '-- Farba pre nové záznami
       If kind = FileBrowser.ItemKind.Diff Then .BackColor = System.Drawing.Color.LightGreen
-      '-- Označiť a zobraziť záznam v ListView
-      If selectItem Then .Selected = True : .EnsureVisible()
+      '-- Označiť záznam v ListView
+      If selectItem Then .Selected = True
       '-- Ikona záznamu
       .ImageKey = imageKey
       '-- Informácie
@@ -241,8 +242,8 @@ Partial Module Globals
       .Tag = data
       '-- Pridať položku do ListView
       fMain.FileListView.Items.Add(item)
-      '-- Nastaviť položku ako vybranú
-      If .Selected Then fMain.FileListView.FocusedItem = item
+      '-- Nastaviť položku ako vybranú a zobraziť ju v ListView
+      If .Selected Then fMain.FileListView.FocusedItem = item : .EnsureVisible()
     End With ' item
 
   End Sub
