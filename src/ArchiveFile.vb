@@ -512,7 +512,7 @@ Friend Class ArchiveFile
 
             Dim v As New SettingsForm()
             v.sFile = FilesPath
-            If (v.ShowDialog() = DialogResult.Cancel) Then Return False
+            If (v.ShowDialog() = DialogResult.Cancel) Then v.Dispose() : Return False
 
             FileName = v.sFile
             VER_TXT = v.sVer
@@ -725,7 +725,7 @@ Friend Class ArchiveFile
         Dim i As Integer = s.IndexOf(StringLookup.Resolve(ChrW(1)))
         If i > 0 Then
             s = s.Substring(0, i)
-        Else
+        ElseIf i = 0 Then
             s = StringLookup.Resolve("")
         End If
         Return s

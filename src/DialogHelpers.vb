@@ -125,6 +125,7 @@ Module DialogHelpers
             ChooseFont = True
         End Select
         dlg.Dispose()
+        startFont.Dispose()
     End Function
     Friend Function ChooseColor(ByRef color As Integer) As Boolean
         Dim dlg As New ColorDialog
