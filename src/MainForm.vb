@@ -162,7 +162,7 @@ Partial Friend Class MainForm
     ''' Показывает настройки
     ''' </summary>
     Private Sub mnuSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSettings.Click
-        Dim fSettings As MainForm2 = New MainForm2()
+        Dim fSettings As OptionsForm = New OptionsForm()
         fSettings.ShowDialog()
         fSettings.Dispose()
     End Sub

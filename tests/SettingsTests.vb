@@ -3,7 +3,7 @@ Public Class SettingsTests
     Private Function Dialog(f As MainForm, association As Boolean, position As Boolean, Optional ByRef boxes As List(Of String) = Nothing) As Boolean
         Dim shown As Boolean
         boxes = WithDialogs(Sub() f.mnuSettings.PerformClick(), Sub(frm)
-                                                            Dim settings = TryCast(frm, MainForm2)
+                                                            Dim settings = TryCast(frm, OptionsForm)
                                                             If settings Is Nothing Then frm.DialogResult = DialogResult.OK : Return
                                                             shown = settings.AssociationCheckBox.Checked
                                                             settings.AssociationCheckBox.Checked = association

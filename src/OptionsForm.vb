@@ -1,6 +1,6 @@
 Imports Microsoft.Win32
 
-Class MainForm2
+Class OptionsForm
 
     Private Const SHCNE_ASSOCCHANGED As Integer = &H8000000
     Private Const SHCNF_FLUSHNOWAIT As Integer = &H2000

@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class MainForm2
+Partial Class OptionsForm
     Inherits System.Windows.Forms.Form
 
     'Form overrides dispose to clean up the component list.
@@ -84,7 +84,7 @@ Partial Class MainForm2
         Me.cmdEXIT.Text = Global.StringLookup.Resolve("ʌʂʁʃʀ")
         Me.cmdEXIT.UseVisualStyleBackColor = True
         '
-        'MainForm2
+        'OptionsForm
         '
         Me.AcceptButton = Me.cmdSAVE
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
