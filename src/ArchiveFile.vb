@@ -134,11 +134,11 @@ Friend Class ArchiveFile
             st = 10
         End If
 
-        Return Crc32.UpdateCrc(0, HeadData, 28, st)
+        Return Crc16.UpdateCrc(0, HeadData, 28, st)
     End Function
 
     Private Function GetFileCrc(ByRef FileData() As Byte, ByVal Pos As Integer, ByVal Length As Integer) As Integer
-        Dim crc As Integer = Crc32.UpdateCrc(0, FileData, Pos + 2, Length)
+        Dim crc As Integer = Crc16.UpdateCrc(0, FileData, Pos + 2, Length)
         Dim skip As Integer
         If Ver = VER_11 Then
             skip = V11_SKIP
@@ -146,7 +146,7 @@ Friend Class ArchiveFile
             skip = V9_SKIP
         End If
 
-        Return Crc32.UpdateCrc(crc, FileData, Pos + Length + 4, skip - 4)
+        Return Crc16.UpdateCrc(crc, FileData, Pos + Length + 4, skip - 4)
     End Function
 
     'cita obsah archivu DB1

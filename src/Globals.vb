@@ -50,7 +50,7 @@ Partial Module Globals
       fMain.Top = (Screen.PrimaryScreen.Bounds.Height - fMain.Height) / 2
     End If
 
-    Crc32.InitCrcTable()
+    Crc16.InitCrcTable()
 
     '-- Pracovný adresár
     Dim SetDir As String = GetSetting(APP_NAME, SETT_STR, "Folder", "")

@@ -2,7 +2,7 @@
 ' header, the entries' data, the directory of entries, and the footer.
 Friend Module ArchiveBytes
     Friend Function WriteArchive(fileName As String, ParamArray entries As String()) As String
-        Crc32.InitCrcTable()
+        Crc16.InitCrcTable()
         Dim out As New List(Of Byte)(New Byte(37) {})
         out(0) = &HD7 : out(1) = &H7
         Dim offsets As New List(Of Integer)
@@ -21,8 +21,8 @@ Friend Module ArchiveBytes
             BigEndian(entries(i).Length + 5).CopyTo(rec, c + 5)
             BigEndian(1000000000).CopyTo(rec, c + 9)
             BigEndian(1000000000).CopyTo(rec, c + 13)
-            Dim crc As Integer = Crc32.UpdateCrc(0, rec, 2, name.Length)
-            crc = Crc32.UpdateCrc(crc, rec, name.Length + 4, 25)
+            Dim crc As Integer = Crc16.UpdateCrc(0, rec, 2, name.Length)
+            crc = Crc16.UpdateCrc(crc, rec, name.Length + 4, 25)
             rec(name.Length + 2) = CByte(crc >> 8) : rec(name.Length + 3) = CByte(crc And &HFF)
             out.AddRange(rec)
         Next
@@ -30,7 +30,7 @@ Friend Module ArchiveBytes
         Dim head As Byte() = out.ToArray()
         head(28) = 0 : head(29) = CByte(entries.Length + 1)
         BigEndian(dirPos).CopyTo(head, 30)
-        Dim hcrc As Integer = Crc32.UpdateCrc(0, head, 28, 10)
+        Dim hcrc As Integer = Crc16.UpdateCrc(0, head, 28, 10)
         head(26) = CByte(hcrc >> 8) : head(27) = CByte(hcrc And &HFF)
         File.WriteAllBytes(fileName, head)
         Return fileName

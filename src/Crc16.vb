@@ -1,4 +1,4 @@
-Module Crc32
+Module Crc16
     '==================  Calculate CRC16 on buffer  ===================
     Dim CrcTab(255) As Int32
 
