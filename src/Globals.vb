@@ -30,7 +30,7 @@ Partial Module Globals
     APP_VER = "V" & My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor
     fMain.Text = APP_NAME
 
-    UpdateMainForm()
+    UpdateRecentFilesMenu()
 
     SAVE_POSITION = (GetSetting(APP_NAME, SETT_APP, "SavePosition", "0") = "1")
     ' Iba ak je to nastavené v RegEdit
@@ -120,13 +120,13 @@ Partial Module Globals
     End With
 
     '-- Hlavná obrazovka
-    UpdateMainForm()
+    UpdateRecentFilesMenu()
 
   End Sub
 
   '-- Posledné súbory v menu medzi mnuMRU_Start a mnuMRU_End
   '-----------------------------------------------------------------------------
-  Friend Sub UpdateMainForm()
+  Friend Sub UpdateRecentFilesMenu()
 
     With fMain.mnuFile.DropDownItems
       Dim first As Integer = .IndexOf(fMain.mnuMRU_Start) + 1
@@ -143,7 +143,7 @@ Partial Module Globals
   End Sub
 
   '-----------------------------------------------------------------------------
-  Friend Sub ShowAbout()
+  Friend Sub CheckForUpdate()
     Dim version As String = GetOnlineVersion(GetSetting(APP_NAME, SETT_STR, "UpdateURL", APP_WWW))
     MsgBox("WinPL" & " " & APP_VER & vbCr & vbCr & version, MsgBoxStyle.Information, APP_NAME)
   End Sub

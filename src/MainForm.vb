@@ -172,7 +172,7 @@ Partial Friend Class MainForm
     ''' </summary>
     Private Sub mnuUpdate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuUpdate.Click
         mnuUpdate.Enabled = False
-        Globals.ShowAbout()
+        Globals.CheckForUpdate()
         mnuUpdate.Enabled = True
     End Sub
 
