@@ -15,7 +15,7 @@ Module FileBrowser
         Diff = 5
     End Enum
 
-    Friend ReadOnly ProgID As String = StringLookup.Resolve("-Ųɭ")
+    Friend ReadOnly ArchiveExtension As String = StringLookup.Resolve("-Ųɭ")
 
     'Opens PLLIB library into Library variable and shows media files in Main Window
     Friend Sub OpenLibrary(ByVal fileName As String)
@@ -24,8 +24,8 @@ Module FileBrowser
         fMain.UpdateStatus()
     End Sub
 
-    'Opens PLM Playlist into Library variable and shows media files in Main Window
-    Friend Sub TryLoadLibrary(ByVal fileName As String)
+    'Creates a PLLIB library from the selected files and shows the folder in Main Window
+    Friend Sub CreateLibrary(ByVal fileName As String)
         library = New ArchiveFile
         library.CreateArchive(fileName)
         library = Nothing
@@ -96,7 +96,7 @@ Module FileBrowser
             Next
             files = dirInfo.GetFiles
             For Each fileItem As FileInfo In files
-                If fileItem.Extension.ToLower = ProgID Then
+                If fileItem.Extension.ToLower = ArchiveExtension Then
                     kind = ItemKind.ArchFile
                     itemColor = System.Drawing.Color.LightGreen
                 Else

@@ -213,7 +213,7 @@ Partial Friend Class MainForm
     End Sub
 
     Private Sub tsbADD_Click(ByVal sender As Object, ByVal e As EventArgs) Handles tsbADD.Click
-        FileBrowser.TryLoadLibrary(CType(Me.FileListView.Tag, String))
+        FileBrowser.CreateLibrary(CType(Me.FileListView.Tag, String))
     End Sub
 
     ''' <summary>

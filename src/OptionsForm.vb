@@ -12,13 +12,13 @@ Class OptionsForm
     End Sub
 
     Private Sub Form_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        AssociationCheckBox.Checked = Me.IsAssociated(ProgID)
+        AssociationCheckBox.Checked = Me.IsAssociated(ArchiveExtension)
         chkPosition.Checked = SAVE_POSITION
     End Sub
 
     Private Sub cmdSAVE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSAVE.Click
 
-        Dim fUpdate As Boolean = ApplyChanges(ProgID)
+        Dim fUpdate As Boolean = ApplyChanges(ArchiveExtension)
 
         If (fUpdate) Then
             NotifyShellAssocChanged()

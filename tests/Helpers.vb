@@ -5,7 +5,7 @@ Friend Module Helpers
 
     ' The path of an archive named name in dir, with the extension the program marks as an archive.
     Friend Function Target(dir As String, name As String) As String
-        Return Path.Combine(dir, name & FileBrowser.ProgID)
+        Return Path.Combine(dir, name & FileBrowser.ArchiveExtension)
     End Function
 
     Friend Function NewFolder() As String

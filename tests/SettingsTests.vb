@@ -18,11 +18,11 @@ Public Class SettingsTests
         Dim f As MainForm = StartIn(NewFolder())
         Try
             Dim before As Boolean = Dialog(f, True, True)
-            Assert.NotNull(Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(FileBrowser.ProgID))
-            Dim command As Object = Microsoft.Win32.Registry.GetValue(Microsoft.Win32.Registry.ClassesRoot.Name & "\" & Globals.SETT_APP & FileBrowser.ProgID & "\Shell\Open\Command", "", Nothing)
+            Assert.NotNull(Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(FileBrowser.ArchiveExtension))
+            Dim command As Object = Microsoft.Win32.Registry.GetValue(Microsoft.Win32.Registry.ClassesRoot.Name & "\" & Globals.SETT_APP & FileBrowser.ArchiveExtension & "\Shell\Open\Command", "", Nothing)
             Assert.Equal("""" & Application.StartupPath & "\WinPL.exe"" ""%1"" 1", command)
             Assert.True(Dialog(f, False, True))
-            Assert.Null(Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(FileBrowser.ProgID))
+            Assert.Null(Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(FileBrowser.ArchiveExtension))
             Assert.False(Dialog(f, before, True))
             Assert.Equal("1", GetSetting(Globals.APP_NAME, Globals.SETT_APP, "SavePosition", ""))
         Finally
@@ -34,7 +34,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub AnAssociationThatCannotBeWrittenIsReportedAndNotTakenAsMade()
         ' A file where the registry keeps the extension's key: the key cannot be created.
-        Dim blocker As String = Path.Combine(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "ClassesRoot", FileBrowser.ProgID)
+        Dim blocker As String = Path.Combine(Environment.GetEnvironmentVariable("MONO_REGISTRY_PATH"), "ClassesRoot", FileBrowser.ArchiveExtension)
         Directory.CreateDirectory(Path.GetDirectoryName(blocker))
         File.WriteAllText(blocker, "")
         Dim f As MainForm = StartIn(NewFolder())
@@ -42,11 +42,11 @@ Public Class SettingsTests
             Dim boxes As List(Of String) = Nothing
             Dialog(f, True, False, boxes)
             Assert.Single(boxes)
-            Assert.Null(Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(Globals.SETT_APP & FileBrowser.ProgID))
+            Assert.Null(Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(Globals.SETT_APP & FileBrowser.ArchiveExtension))
         Finally
             f.Close()
             File.Delete(blocker)
-            Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(Globals.SETT_APP & FileBrowser.ProgID, False)
+            Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(Globals.SETT_APP & FileBrowser.ArchiveExtension, False)
         End Try
     End Sub
 End Class
