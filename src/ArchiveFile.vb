@@ -81,7 +81,7 @@ Friend Class ArchiveFile
 
         Try
             ba = br.ReadBytes(2)
-            Ver = HexToInt(ba(0), ba(1))
+            Ver = BETo2ByteInt(ba(0), ba(1))
 
             Select Case Ver
                 Case VER_9
@@ -106,7 +106,7 @@ Friend Class ArchiveFile
             headcrc = GetHeadCrc(ba)
 
             Dim rHeadCrc As Integer
-            rHeadCrc = HexToInt(ba(26), ba(27))
+            rHeadCrc = BETo2ByteInt(ba(26), ba(27))
 
             If headcrc <> rHeadCrc Then
                 MsgBox("Header CRC error", MsgBoxStyle.Exclamation, StringLookup.Resolve("Rŭɭ͒э"))
@@ -185,7 +185,7 @@ Friend Class ArchiveFile
                                     Next
 
                                     fnpos += .DlzMena + 1
-                                    .Crc = HexToInt(b(fnpos), b(fnpos + 1))
+                                    .Crc = BETo2ByteInt(b(fnpos), b(fnpos + 1))
                                     If .Crc <> GetFileCrc(b, pos, .DlzMena) Then
                                         ItemColor = Color.LightCoral
                                         CRCError = True
@@ -205,9 +205,9 @@ Friend Class ArchiveFile
                                     fnpos += 5
                                     .Velk = BETo4ByteInt(b(fnpos), b(fnpos + 1), b(fnpos + 2), b(fnpos + 3))
                                     fnpos += 4
-                                    .PackDate = DosDateTo4ByteDate(b(fnpos), b(fnpos + 1), b(fnpos + 2), b(fnpos + 3))
+                                    .PackDate = UnixTimeToDate(b(fnpos), b(fnpos + 1), b(fnpos + 2), b(fnpos + 3))
                                     fnpos += 4
-                                    .FileDate = DosDateTo4ByteDate(b(fnpos), b(fnpos + 1), b(fnpos + 2), b(fnpos + 3))
+                                    .FileDate = UnixTimeToDate(b(fnpos), b(fnpos + 1), b(fnpos + 2), b(fnpos + 3))
 
                                     Globals.AddListItem(FileBrowser.ItemKind.File, .Meno, StringLookup.Resolve(""), .Velk, .FileDate, .PackDate, .Offset, StringLookup.Resolve("bŪɮͤ"), False, ItemColor)
 
@@ -299,7 +299,7 @@ Friend Class ArchiveFile
 
             Select Case Ver
                 Case VER_9
-                    HeadSize = 30
+                    HeadSize = V9_FOOT_SIZE
                     ba = ImageResources.HeadEnd_V9
                 Case VER_11
                     HeadSize = V11_FOOT_SIZE
@@ -332,7 +332,7 @@ Friend Class ArchiveFile
             Dim ba() As Byte
             Dim si As ListView.SelectedListViewItemCollection
             Dim lvi As ListViewItem
-            Dim FileName As String
+            Dim entryPath As String
             Dim dPath As String
 
             If Globals.CountSelectedItems(False, False) = 0 Then Return
@@ -355,13 +355,13 @@ Friend Class ArchiveFile
                 br.BaseStream.Position = p.Offset
                 ba = br.ReadBytes(p.Size)
 
-                FileName = Path.GetFullPath(baseFull & p.Name)
-                If Not FileName.StartsWith(baseFull, StringComparison.OrdinalIgnoreCase) Then Continue For
+                entryPath = Path.GetFullPath(baseFull & p.Name)
+                If Not entryPath.StartsWith(baseFull, StringComparison.OrdinalIgnoreCase) Then Continue For
 
-                CreateFolder(FileBrowser.GetParentDirectory(FileName))
+                CreateFolder(FileBrowser.GetParentDirectory(entryPath))
 
-                File.WriteAllBytes(FileName, ba)
-                SetFileDate(FileName, p.Date)
+                File.WriteAllBytes(entryPath, ba)
+                SetFileDate(entryPath, p.Date)
             Next
         Catch ex As Exception
             MsgBox("Error: " & ex.Message, MsgBoxStyle.Critical, StringLookup.Resolve("Rŭɭ͒э"))
@@ -470,16 +470,16 @@ Friend Class ArchiveFile
         ba(c + 7) = ub(1)
         ba(c + 8) = ub(0)
 
-        Dim dos As Integer = DateToDosDate(Now)
-        ob = BitConverter.GetBytes(dos)
+        Dim unixTime As Integer = DateToUnixTime(Now)
+        ob = BitConverter.GetBytes(unixTime)
 
         ba(c + 9) = ob(3)
         ba(c + 10) = ob(2)
         ba(c + 11) = ob(1)
         ba(c + 12) = ob(0)
 
-        dos = DateToDosDate(q.Date)
-        ob = BitConverter.GetBytes(dos)
+        unixTime = DateToUnixTime(q.Date)
+        ob = BitConverter.GetBytes(unixTime)
 
         ba(c + 13) = ob(3)
         ba(c + 14) = ob(2)
@@ -586,7 +586,7 @@ Friend Class ArchiveFile
 
             Select Case Ver
                 Case VER_9
-                    HeadSize = 30
+                    HeadSize = V9_FOOT_SIZE
                     ba = ImageResources.HeadEnd_V9
                 Case VER_11
                     HeadSize = V11_FOOT_SIZE
@@ -736,12 +736,12 @@ Friend Class ArchiveFile
     End Function
 
 
-    Private Function HexToInt(ByVal a As Byte, ByVal b As Byte) As Integer
+    Private Function BETo2ByteInt(ByVal a As Byte, ByVal b As Byte) As Integer
         Return a * 256 + b
     End Function
 
-    'prevedie DOS datum na datetime
-    Private Function DosDateTo4ByteDate(ByVal a As Byte, ByVal b As Byte, ByVal c As Byte, ByVal d As Byte) As Date
+    'prevedie Unix cas na datetime
+    Private Function UnixTimeToDate(ByVal a As Byte, ByVal b As Byte, ByVal c As Byte, ByVal d As Byte) As Date
         Dim q As UInt32 = BETo4ByteInt(a, b, c, d)
         Select Case q
             Case 0
@@ -755,7 +755,7 @@ Friend Class ArchiveFile
     End Function
 
 
-    Private Function DateToDosDate(ByVal d As Date) As Integer
+    Private Function DateToUnixTime(ByVal d As Date) As Integer
         If d >= New Date(662380416000000000) Then
             Return Integer.MinValue
         End If
@@ -764,8 +764,7 @@ Friend Class ArchiveFile
             d = d.ToUniversalTime()
         End If
 
-        Dim a As Date = d
-        Dim ba As New Date(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)
-        Return CInt((a - ba).TotalSeconds)
+        Dim epoch As New Date(1970, 1, 1, 0, 0, 0, DateTimeKind.Utc)
+        Return CInt((d - epoch).TotalSeconds)
     End Function
 End Class
