@@ -258,8 +258,7 @@ Partial Module Globals
     For Each item As ListViewItem In fMain.FileListView.SelectedItems
 
       '-- Dáta ukazujem v položke
-      Dim tagValue As Object = item.Tag
-      Dim data As ListItemData = CType(tagValue, ListItemData)
+      Dim data As ListItemData = CType(item.Tag, ListItemData)
 
       '-- Kontrola typu záznamu
       With data

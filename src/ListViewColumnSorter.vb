@@ -2,7 +2,6 @@ Imports App.Globals
 Imports System.Collections
 Imports System.Collections.Generic
 Imports System.Windows.Forms
-Imports System.Security.Principal
 
 
 Public Class ListViewColumnSorter
@@ -36,13 +35,13 @@ Public Class ListViewColumnSorter
             Dim compareResult As Integer
 
             If ti1.Sort = ti2.Sort Then
-                If ColumnType = 1 Then 'compare numbers
+                If ColumnType = ColumnTypes.Size Then 'compare numbers
                     Dim int1 As Integer
                     Dim int2 As Integer
                     Integer.TryParse(f1, Globalization.NumberStyles.AllowThousands, Globalization.CultureInfo.CurrentCulture, int1)
                     Integer.TryParse(f2, Globalization.NumberStyles.AllowThousands, Globalization.CultureInfo.CurrentCulture, int2)
                     compareResult = ObjectCompare.Compare(int1, int2)
-                ElseIf ColumnType = 2 Then 'compare dates
+                ElseIf ColumnType = ColumnTypes.DateTime Then 'compare dates
                     Dim date1 As DateTime
                     Dim date2 As DateTime
                     DateTime.TryParse(f1, Globalization.CultureInfo.CurrentCulture, Globalization.DateTimeStyles.None, date1)
