@@ -20,8 +20,7 @@ Partial Friend Class MainForm
                 SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "WindowState", "0")
             Case Else
                 Me.WindowState = FormWindowState.Normal
-                Dim sKey As String = StringLookup.Resolve("Rŭɭ͒э")
-                SaveSetting(sKey, SETT_STR, "Height", Me.Height)
+                SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "Height", Me.Height)
                 SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "Width", Me.Width)
                 SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "Left", Me.Left)
                 SaveSetting(StringLookup.Resolve("Rŭɭ͒э"), SETT_STR, "Top", Me.Top)
@@ -49,36 +48,36 @@ Partial Friend Class MainForm
         Dim sText As String = ""
         If Not library Is Nothing Then sText = library.FileName & sText
 
-        Dim sTitle As String = CType(Me.FileListView.Tag, String)
-        Dim sFn As String = DialogHelpers.ShowSaveFileDialog("", "", FileBrowser.GetFileNameOnly(sText), sTitle)
+        Dim sDir As String = CType(Me.FileListView.Tag, String)
+        Dim sFn As String = DialogHelpers.ShowSaveFileDialog("", "", FileBrowser.GetFileNameOnly(sText), sDir)
         Select Case sFn
             Case "" : Exit Sub
         End Select
 
         sText = "Rŭɭ͒э" & APP_VER & """ĩ" & Now.ToString(FMT_DATE) & "("
-        Dim lenDate As Integer = 12
+        Dim lenSize As Integer = 12
         Dim lenStamp As Integer = Now.ToString(FMT_DATE).Length
-        Dim dd As Integer
+        Dim lenName As Integer
         If Not library Is Nothing Then
             sText &= vbCrLf & library.FileName & """ĩ" & library.FileSize.ToString(FMT_SIZE) & " " & library.FileDate & "("
-            dd = library.MaxFileLen
+            lenName = library.MaxFileLen
         Else
-            dd = 40
+            lenName = 40
         End If
 
-        sText &= vbTab & "ĉȏ̋" & "".PadRight(dd) & "WŪɸͤ".PadLeft(lenDate) & vbCrLf
-        sText &= StrDup(dd + lenDate + lenStamp + 2, ",") & vbCrLf
+        sText &= vbTab & "ĉȏ̋" & "".PadRight(lenName) & "WŪɸͤ".PadLeft(lenSize) & vbCrLf
+        sText &= StrDup(lenName + lenSize + lenStamp + 2, ",") & vbCrLf
 
         Dim fi As ListViewItem
         For Each fi In Me.FileListView.Items
             Dim fs As Globals.ListItemData = CType(fi.Tag, Globals.ListItemData)
             If fs.Kind = FileBrowser.ItemKind.Up Then Continue For
 
-            sText &= fi.Text.PadRight(dd)
+            sText &= fi.Text.PadRight(lenName)
             If fs.Kind = FileBrowser.ItemKind.Dir Then
-                sText &= "Gŋɓ".PadLeft(lenDate)
+                sText &= "Gŋɓ".PadLeft(lenSize)
             Else
-                sText &= fi.SubItems(1).Text.PadLeft(lenDate)
+                sText &= fi.SubItems(1).Text.PadLeft(lenSize)
             End If
             sText &= """ġ" & fi.SubItems(2).Text & vbCrLf
         Next
@@ -227,7 +226,7 @@ Partial Friend Class MainForm
             Case 1 ' файл
                 opt = FileIO.UIOption.AllDialogs
             Case Else
-                If MsgBox("Delete " & CType(iSel, String) & " items?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "") = MsgBoxResult.No Then Exit Sub
+                If MsgBox("Delete " & iSel & " items?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "") = MsgBoxResult.No Then Exit Sub
                 opt = FileIO.UIOption.OnlyErrorDialogs
         End Select
 
@@ -270,19 +269,18 @@ Partial Friend Class MainForm
     ''' </summary>
     ''' <param name="sPattern"></param>
     Private Sub SelectGroup(ByVal sPattern As String, ByVal bSel As Boolean)
-        Dim sPath As String = "Rŭɭ͒э"
-        Dim sFile As String = GetSetting(sPath, SETT_STR, "Mask", ")Ĭɱ")
+        Dim sApp As String = "Rŭɭ͒э"
+        Dim sLastMask As String = GetSetting(sApp, SETT_STR, "Mask", ")Ĭɱ")
 
-        Dim sMask As String = InputBox("Mask:", sPattern, sFile, -1, -1).Trim()
+        Dim sMask As String = InputBox("Mask:", sPattern, sLastMask, -1, -1).Trim()
         Select Case sMask
             Case "" : Exit Sub
         End Select
 
-        SaveSetting(sPath, SETT_STR, "Mask", sMask)
+        SaveSetting(sApp, SETT_STR, "Mask", sMask)
 
-        Dim lic As System.Windows.Forms.ListView.ListViewItemCollection = fMain.FileListView.Items
         Dim li As ListViewItem
-        For Each li In lic
+        For Each li In fMain.FileListView.Items
             Dim fs As Globals.ListItemData = CType(li.Tag, Globals.ListItemData)
             Select Case fs.Kind
                 Case FileBrowser.ItemKind.Up
@@ -307,9 +305,8 @@ Partial Friend Class MainForm
     ''' Отмечает/сбрасывает все пункты в списке
     ''' </summary>
     Private Sub SelectAll(ByVal bInvert As Boolean)
-        Dim lic As System.Windows.Forms.ListView.ListViewItemCollection = fMain.FileListView.Items
         Dim li As ListViewItem
-        For Each li In lic
+        For Each li In fMain.FileListView.Items
             Dim fs As Globals.ListItemData = CType(li.Tag, Globals.ListItemData)
             Select Case fs.Kind
                 Case FileBrowser.ItemKind.Up
@@ -442,8 +439,7 @@ Partial Friend Class MainForm
                         FileBrowser.ListDirectory("", .FullPath)
                         Me.Text = "Rŭɭ͒э"
                     Else
-                        Dim l As Integer = .FullPath.Length
-                        Select Case l
+                        Select Case .FullPath.Length
                             Case Is < 4 '  up to path root
                                 FileBrowser.ListDrives(.FullPath)
                             Case Else
@@ -464,8 +460,7 @@ Partial Friend Class MainForm
     End Sub
 
     Private Sub doItemDragEnter(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles FileListView.DragEnter
-        Dim b As Boolean = e.Data.GetDataPresent(DataFormats.FileDrop)
-        If b Then
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             e.Effect = DragDropEffects.Copy
         Else
             e.Effect = DragDropEffects.None
@@ -473,8 +468,7 @@ Partial Friend Class MainForm
     End Sub
 
     Private Sub doItemDragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles FileListView.DragDrop
-        Dim b As Boolean = e.Data.GetDataPresent(DataFormats.FileDrop)
-        If b Then
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             Dim sa As String() = CType(e.Data.GetData(DataFormats.FileDrop), String())
             For Each s As String In sa
                 FileBrowser.OpenLibrary(s)
@@ -520,9 +514,8 @@ Partial Friend Class MainForm
         Dim iSizFiles As Long
         Dim ss As String = ""
 
-        Dim sc As ListView.SelectedListViewItemCollection = fMain.FileListView.SelectedItems
         Dim li As ListViewItem
-        For Each li In sc
+        For Each li In fMain.FileListView.SelectedItems
             Dim kn As Globals.ListItemData = CType(li.Tag, Globals.ListItemData)
 
             If kn.Kind = FileBrowser.ItemKind.File Or kn.Kind = FileBrowser.ItemKind.ArchFile Then
